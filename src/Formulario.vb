@@ -669,11 +669,11 @@ Public Class Formulario
         CheckMudancas()
     End Sub
 
-    Private Sub txtFacebook_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtFacebook_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFacebook.TextChanged
         CheckMudancas()
     End Sub
 
-    Private Sub txtFacebook_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtFacebook_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtFacebook.KeyPress
         If e.KeyChar = Convert.ToChar(1) Then
             DirectCast(sender, System.Windows.Forms.TextBox).SelectAll()
             e.Handled = True

@@ -469,9 +469,22 @@ Public Class Principal
         'Antes de chamar Menus e Controles, obtém as variáveis das  Configurações 
         ObterConfiguracao()
         If exibirLogin = True Then
-            Login.Tag = Segment(dbArquivo, "\", SegmentCount(dbArquivo, "\"))
+            Login.Tag = Segment(abrir.FileName, "\", SegmentCount(abrir.FileName, "\"))
             Login.ShowDialog()
             Login.Close()
+            If Me.Tag = 0 Then
+                conn.Close()
+                conn.Dispose()
+                Lv1.Items.Clear()
+                Me.Text = "Agenda MIRIDEX Beta"
+                HabilitaControles()
+                dbArquivo = String.Empty
+                TotalLinhas = 0
+                MessageBox.Show("Não foi carregado nenhum arquivo!" & vbLf & "Crie uma nova agenda ou abra uma existente", "Agenda MIRIDEX Beta", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Me.Tag = -1
+                abrir.Dispose()
+                Exit Sub
+            End If
         End If
         ObterConfiguracao()
         LocalizaVozes() 'Com base na voz padrão (Nomevoz, procura uma voz para leitura)
@@ -1390,7 +1403,7 @@ Public Class Principal
         Try
             'Exibe o arquivo da Ferramenta Agenda em chm Compilado 
             If IO.File.Exists(Application.StartupPath & "\Agenda MIRIDEX.chm") Then
-                Process.Start(Application.StartupPath & "\agenda MIRIDEX.chm")
+                Process.Start(Application.StartupPath & "\Agenda MIRIDEX.chm")
             Else
                 MessageBox.Show("O arquivo de ajuda, Agenda.chm não foi encontrado.", "Agenda MIRIDEX Beta", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
@@ -2071,7 +2084,7 @@ Public Class Principal
     Private Function RecuperaUltArq() As String
         'Esta rotina deve abrir o arquivo de configuração e retornar o último arquivo usado 
         Dim conn1 As OleDb.OleDbConnection = New OleDb.OleDbConnection
-        conn1 = CriarConexao(Application.StartupPath & "\agenda MIRIDEX.cfg")
+        conn1 = CriarConexao(Application.StartupPath & "\Agenda MIRIDEX.cfg")
         conn1.Open()
         Dim cmm As OleDb.OleDbCommand = conn1.CreateCommand
         cmm.CommandText = "Select UltArq from config where ultarq <>''"
@@ -2155,7 +2168,7 @@ Public Class Principal
             Next
             If .cmbVoz.Items.Count = 0 Then ' Garante que o primeiro item seja selecionado 
                 .cmbVoz.SelectedIndex = -1
-            ElseIf .cmbVoz.Items.Count > 0 And Not System.IO.Directory.Exists(Application.StartupPath & "\sons\Numeros\" & Nomevoz) Then
+            ElseIf .cmbVoz.Items.Count > 0 And Not System.IO.Directory.Exists(Application.StartupPath & "\Sons\Numeros\" & Nomevoz) Then
                 .cmbVoz.SelectedIndex = 0
                 .AtualizaVoz(.cmbVoz.Items(0).ToString)
             Else 'Prepara para usar a última voz configurada 
