@@ -3,7 +3,7 @@
 set -eu
 cd "$(dirname "$0")"
 source ./setup.sh
-dotnet build src/AgendaMIRIDEX.vbproj -v q -nologo
+dotnet build src/AgendaMIRIDEX.vbproj -v q -nologo -clp:ErrorsOnly
 if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:99
   if [ ! -e /tmp/.X11-unix/X99 ]; then
