@@ -95,7 +95,7 @@ Public Class Formulario
                 If siglaEstado >= 0 Then
                     NomeEst = NomeEstados(siglaEstado)
                 Else
-                    If indEst > 0 Then
+                    If indEst >= 0 Then
                         NomeEst = NomeEstados(indEst)
                     Else
                         NomeEst = " "

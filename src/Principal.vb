@@ -1699,7 +1699,7 @@ Public Class Principal
                         Dim inEstados As Integer = Array.IndexOf(NomeEstados, Estado, 0)
                         If inSigla >= 0 Then
                             Estado = NomeEstados(inSigla)
-                        ElseIf inEstados > 0 Then
+                        ElseIf inEstados >= 0 Then
                             Estado = NomeEstados(inEstados)
                         Else
                             Estado = " "
@@ -2164,7 +2164,7 @@ Public Class Principal
             .cmbVoz.Items.Clear()
             .cmbVoz.Text = "Adicione vozes"
             For Each folder In System.IO.Directory.GetDirectories(Application.StartupPath & "\Sons\Numeros")
-                .cmbVoz.Items.Add(Segment(folder, "\", SegmentCount(folder, "\")))
+                .cmbVoz.Items.Add(IO.Path.GetFileName(folder))
             Next
             If .cmbVoz.Items.Count = 0 Then ' Garante que o primeiro item seja selecionado 
                 .cmbVoz.SelectedIndex = -1

@@ -72,4 +72,24 @@ Friend Module Programa
     Public Sub Contato(ByVal nome As String, Optional ByVal telefone As String = "1111-2222", Optional ByVal aniversario As String = " ", Optional ByVal email As String = " ")
         IncluirRegistro(nome, telefone, " ", " ", " ", " ", email, " ", " ", " ", " ", " ", " ", aniversario, " ", " ", " ", " ", " ", " ", " ", " ", " ", " ")
     End Sub
+
+    ''' <summary>The main menu's item under these captions, for example "Ferramentas", "Opções".</summary>
+    Public Function Item(ParamArray legendas() As String) As MenuItem
+        Dim itens As Menu.MenuItemCollection = Principal.Menu.MenuItems
+        Dim achado As MenuItem = Nothing
+        For Each legenda As String In legendas
+            achado = itens.Cast(Of MenuItem).First(Function(m) m.Text.Replace("&", "") = legenda)
+            achado.PerformSelect()
+            itens = achado.MenuItems
+        Next
+        Return achado
+    End Function
+
+    ''' <summary>The next InputBox is answered with texto.</summary>
+    Public Sub Digitar(ByVal dialogos As Dialogos, ByVal texto As String)
+        dialogos.Janela(Of Form)(Sub(f)
+                                     f.Controls.OfType(Of TextBox).Single().Text = texto
+                                     f.DialogResult = DialogResult.OK
+                                 End Sub)
+    End Sub
 End Module

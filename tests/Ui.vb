@@ -82,7 +82,11 @@ Friend Class Dialogos
                            f.DialogResult = DialogResult.Cancel
                            Exit Sub
                        End If
-                       If TypeOf dono Is FileDialog Then DirectCast(dono, FileDialog).FileName = caminho
+                       If TypeOf dono Is FileDialog Then
+                           DirectCast(dono, FileDialog).FileName = caminho
+                           ' Else Mono's file dialog takes the closing for a cancel.
+                           GetType(FileDialog).GetField("disable_form_closed_event", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(dono, True)
+                       End If
                        If TypeOf dono Is FolderBrowserDialog Then DirectCast(dono, FolderBrowserDialog).SelectedPath = caminho
                        f.DialogResult = DialogResult.OK
                    End Sub)
