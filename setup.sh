@@ -11,5 +11,6 @@ locale -a 2>/dev/null | grep -qi '^pt_BR\.utf-\?8$' || localedef -i pt_BR -f UTF
 unset LC_ALL
 export LANG=pt_BR.UTF-8
 export MONO_IOMAP=all
+export ALSA_CONFIG_PATH="$PWD/stubs/asound.conf"
 export FONTCONFIG_FILE="$PWD/stubs/fonts.conf"
 export DOTNET_CLI_TELEMETRY_OPTOUT=1 DOTNET_NOLOGO=1

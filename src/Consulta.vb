@@ -67,7 +67,7 @@ Public Class Consulta
                 Valor = Replace(Valor, vbCrLf, "|")
                 myStrArray = Split(Valor, "|")
 
-                vPosicao = SendMessage(.Handle.ToInt32, EM_LINEFROMCHAR, -1, 0)
+                vPosicao = UBound(Split(.Text.Substring(0, .SelectionStart), vbCrLf))
                 CampoSelecionado = myStrArray(vPosicao)
 
                 ' "Celular 1: 555" gives "Celular 1:", index 2, so Pos is 3. No colon or no match
@@ -136,7 +136,7 @@ Public Class Consulta
                 Valor = Replace(Valor, vbCrLf, "|")
                 myStrArray = Split(Valor, "|")
 
-                vPosicao = SendMessage(.Handle.ToInt32, EM_LINEFROMCHAR, -1, 0)
+                vPosicao = UBound(Split(.Text.Substring(0, .SelectionStart), vbCrLf))
                 DadoCampo = myStrArray(vPosicao)
 
                 If DadoCampo <> String.Empty Then
