@@ -3,6 +3,18 @@
 set -eu
 cd "$(dirname "$0")"
 source ./setup.sh
+# A printer is a device: a PDF printer (CUPS-PDF) stands in for it; what is printed lands in ~/PDF.
+faltam=()
+for p in cups printer-driver-cups-pdf; do dpkg -s "$p" >/dev/null 2>&1 || faltam+=("$p"); done
+if [ ${#faltam[@]} -gt 0 ]; then
+  apt-get update -q && DEBIAN_FRONTEND=noninteractive apt-get install -y -q "${faltam[@]}"
+fi
+pgrep -x cupsd >/dev/null || cupsd
+for i in 1 2 3 4 5 6 7 8 9 10; do lpstat -r 2>/dev/null | grep -q "is running" && break; sleep 1; done
+if ! lpstat -d 2>/dev/null | grep -q ':'; then
+  lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_noopt.ppd
+  lpadmin -d PDF
+fi
 dotnet build src/AgendaMIRIDEX.vbproj -v q -nologo -clp:ErrorsOnly
 if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:99
