@@ -94,7 +94,7 @@ Public Class ImportacaoTests
                         ' The same file again finds the contact already there.
                         dialogos.Arquivo(vcf)
                         Item("Ferramentas", "Importar Contatos", "arquivos VCF - Celular").PerformClick()
-                        Assert.Contains("Total de contatos já existentes na lista: 1.", dialogos.Mensagens.Last())
+                        Assert.Contains(dialogos.Mensagens, Function(m) m.EndsWith("Total de contatos já existentes na lista: 1."))
                     End Sub)
     End Sub
 

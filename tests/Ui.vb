@@ -51,6 +51,7 @@ Friend Class Dialogos
     Private ReadOnly atendidas As New HashSet(Of Form)
     Private ReadOnly lidas As New HashSet(Of Form)
     Public ReadOnly Mensagens As New List(Of String)
+    Private ReadOnly fio As Thread = Thread.CurrentThread
 
     Public Sub New()
         relogio.Start()
@@ -108,6 +109,11 @@ Friend Class Dialogos
     End Function
 
     Private Sub relogio_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles relogio.Tick
+        ' Mono may fire a finished test's timer on the next test's thread.
+        If fio IsNot Thread.CurrentThread Then
+            relogio.Stop()
+            Exit Sub
+        End If
         Dim modal As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) Not f.InvokeRequired AndAlso f.Visible AndAlso f.Modal AndAlso Not atendidas.Contains(f))
         If modal Is Nothing Then Exit Sub
         If EhMensagem(modal) AndAlso lidas.Add(modal) Then Mensagens.Add(CStr(Campo(modal, "msgbox_text")))

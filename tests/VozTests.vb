@@ -48,7 +48,9 @@ Public Class VozTests
                         Principal.ActiveControl = Principal.lv1
                         Chamar(Principal, "Principal_KeyDown", Principal, New KeyEventArgs(Keys.D2 Or Keys.Alt))
                         Esperar(Principal.Timer2)
-                        Assert.Equal("9012-3456", Lidos(voz))
+                        Dim ordem As String = Lidos(voz)
+                        Directory.Delete(voz, True)
+                        Assert.Equal("9012-3456", ordem)
                     End Sub)
     End Sub
 
@@ -68,7 +70,9 @@ Public Class VozTests
                                                          f.btnCancelar.PerformClick()
                                                      End Sub)
                         Chamar(Principal, "MostrarConsulta")
-                        Assert.Equal("9876-5432", Lidos(voz))
+                        Dim ordem As String = Lidos(voz)
+                        Directory.Delete(voz, True)
+                        Assert.Equal("9876-5432", ordem)
                         Assert.Equal("lia@exemplo.com", Clipboard.GetText())
                     End Sub)
     End Sub
