@@ -14,3 +14,14 @@ export MONO_IOMAP=all
 export ALSA_CONFIG_PATH="$PWD/stubs/asound.conf"
 export FONTCONFIG_FILE="$PWD/stubs/fonts.conf"
 export DOTNET_CLI_TELEMETRY_OPTOUT=1 DOTNET_NOLOGO=1
+
+# The CEP web service can't be reached here: its stand-in (stubs/cep) answers on this machine,
+# and the program's requests reach it through http_proxy. Call after the build.
+iniciar_cep() {
+  if ! (exec 3<>/dev/tcp/127.0.0.1/8089) 2>/dev/null; then
+    mono stubs/cep/bin/Debug/net48/Cep.exe 8089 >/dev/null 2>&1 &
+    CEP_PID=$!
+    for i in 1 2 3 4 5 6 7 8 9 10; do (exec 3<>/dev/tcp/127.0.0.1/8089) 2>/dev/null && break; sleep 0.5; done
+  fi
+  export http_proxy=http://127.0.0.1:8089
+}

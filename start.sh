@@ -16,6 +16,8 @@ if ! lpstat -d 2>/dev/null | grep -q ':'; then
   lpadmin -d PDF
 fi
 dotnet build src/AgendaMIRIDEX.vbproj -v q -nologo -clp:ErrorsOnly
+dotnet build stubs/cep/Cep.vbproj -v q -nologo -clp:ErrorsOnly
+iniciar_cep
 if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:99
   if [ ! -e /tmp/.X11-unix/X99 ]; then

@@ -18,6 +18,12 @@ Friend Module Ui
                                       For Each janela As Form In Application.OpenForms.Cast(Of Form).ToList()
                                           janela.Dispose()
                                       Next
+                                      ' The program's default forms that were made but never shown, too.
+                                      Dim formularios As Object = Agenda_MIRIDEX.My.MyProject.Forms
+                                      For Each campo As FieldInfo In formularios.GetType().GetFields(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
+                                          Dim janela As Form = TryCast(campo.GetValue(formularios), Form)
+                                          If janela IsNot Nothing Then janela.Dispose()
+                                      Next
                                   End Try
                               End Sub)
         fio.SetApartmentState(ApartmentState.STA)
