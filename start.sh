@@ -23,6 +23,9 @@ if [ -z "${DISPLAY:-}" ]; then
   if [ ! -e /tmp/.X11-unix/X99 ]; then
     Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &
     sleep 2
+    # A window manager activates the windows (the forms' Activated events) and gives them focus.
+    dpkg -s matchbox-window-manager >/dev/null 2>&1 || DEBIAN_FRONTEND=noninteractive apt-get install -y -q matchbox-window-manager
+    matchbox-window-manager -use_titlebar no >/dev/null 2>&1 &
   fi
   echo "No DISPLAY was set: the program runs on Xvfb at DISPLAY=:99"
 fi
