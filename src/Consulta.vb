@@ -170,6 +170,8 @@ Public Class Consulta
                     End If
 
                     Clipboard.SetText(DadoCampo)
+                    ' Handled, or Mono's text box copies its own text over it on Ctrl+Shift+C.
+                    e.Handled = True
 
                 End If
             End With
