@@ -7,7 +7,7 @@ dotnet build AgendaMIRIDEX.sln -v q -nologo -clp:ErrorsOnly
 iniciar_cep
 trap '[ -z "${CEP_PID:-}" ] || kill "$CEP_PID"' EXIT
 saida=tests/bin/Debug/net48
-cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe* "$saida"/
+cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/* "$saida"/
 # The tests' agendas folder goes to a home of their own.
 export HOME="$(mktemp -d)"
 status=0
