@@ -1,11 +1,14 @@
 # Shared by start.sh and test.sh: installs what is missing and sets the environment the program
 # runs in under Mono. Source it from the project's root.
-paquetes=(mono-complete xvfb xauth fonts-liberation locales)
-faltam=()
-for p in "${paquetes[@]}"; do dpkg -s "$p" >/dev/null 2>&1 || faltam+=("$p"); done
-if [ ${#faltam[@]} -gt 0 ]; then
-  apt-get update -q && DEBIAN_FRONTEND=noninteractive apt-get install -y -q "${faltam[@]}"
-fi
+# Installs those of the Debian packages named that are missing.
+instalar() {
+  local faltam=() p
+  for p in "$@"; do dpkg -s "$p" >/dev/null 2>&1 || faltam+=("$p"); done
+  if [ ${#faltam[@]} -gt 0 ]; then
+    apt-get update -q && DEBIAN_FRONTEND=noninteractive apt-get install -y -q "${faltam[@]}"
+  fi
+}
+instalar mono-complete xvfb xauth fonts-liberation locales
 locale -a 2>/dev/null | grep -qi '^pt_BR\.utf-\?8$' || localedef -i pt_BR -f UTF-8 pt_BR.UTF-8
 
 unset LC_ALL

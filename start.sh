@@ -4,11 +4,7 @@ set -eu
 cd "$(dirname "$0")"
 source ./setup.sh
 # A printer is a device: a PDF printer (CUPS-PDF) stands in for it; what is printed lands in ~/PDF.
-faltam=()
-for p in cups printer-driver-cups-pdf; do dpkg -s "$p" >/dev/null 2>&1 || faltam+=("$p"); done
-if [ ${#faltam[@]} -gt 0 ]; then
-  apt-get update -q && DEBIAN_FRONTEND=noninteractive apt-get install -y -q "${faltam[@]}"
-fi
+instalar cups printer-driver-cups-pdf
 pgrep -x cupsd >/dev/null || cupsd
 for i in 1 2 3 4 5 6 7 8 9 10; do lpstat -r 2>/dev/null | grep -q "is running" && break; sleep 1; done
 if ! lpstat -d 2>/dev/null | grep -q ':'; then
@@ -24,7 +20,7 @@ if [ -z "${DISPLAY:-}" ]; then
     Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &
     sleep 2
     # A window manager activates the windows (the forms' Activated events) and gives them focus.
-    dpkg -s matchbox-window-manager >/dev/null 2>&1 || DEBIAN_FRONTEND=noninteractive apt-get install -y -q matchbox-window-manager
+    instalar matchbox-window-manager
     matchbox-window-manager -use_titlebar no >/dev/null 2>&1 &
   fi
   echo "No DISPLAY was set: the program runs on Xvfb at DISPLAY=:99"

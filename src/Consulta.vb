@@ -4,16 +4,10 @@
 ''' </summary>
 Public Class Consulta
     ''' <summary>
-    ''' With wParam -1 this message returns the zero-based line holding the caret. It matches the
-    ''' split text only while no line wraps.
-    ''' </summary>
-    Public Const EM_LINEFROMCHAR As Integer = &HC9
-    ''' <summary>
     ''' One-based position of the last character spoken, and 0 before the first tick.
     ''' </summary>
     Private pLetra As Integer = 0
     Private DadoNumero As String = String.Empty
-    Private Declare Function SendMessage Lib "user32.dll" Alias "SendMessageA" (ByVal winHandle As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 
     Public Sub New()
         ' This call is required by the designer.

@@ -6,13 +6,13 @@ Public Class CepTests
     Public Sub BuscaCepLeOsTresResultadosDoServico()
         Ui.Executar(Sub()
                         Using f As New Formulario
-                        Dim rua As Hashtable = f.BuscaCep("01310-100")
-                        Assert.Equal("1|SP|São Paulo|Bela Vista|Avenida|Paulista", String.Join("|", rua("tipo"), rua("UF"), rua("cidade"), rua("bairro"), rua("tipologradouro"), rua("logradouro")))
-                        Dim cidade As Hashtable = f.BuscaCep("78175-000")
-                        Assert.Equal("2|MT|Poconé|True", String.Join("|", cidade("tipo"), cidade("UF"), cidade("cidade"), cidade("logradouro") Is Nothing))
-                        Dim desconhecido As Hashtable = f.BuscaCep("11111-111")
-                        Assert.Equal(0, desconhecido("tipo"))
-                        Assert.Equal(1, desconhecido.Count)
+                            Dim rua As Hashtable = f.BuscaCep("01310-100")
+                            Assert.Equal("1|SP|São Paulo|Bela Vista|Avenida|Paulista", String.Join("|", rua("tipo"), rua("UF"), rua("cidade"), rua("bairro"), rua("tipologradouro"), rua("logradouro")))
+                            Dim cidade As Hashtable = f.BuscaCep("78175-000")
+                            Assert.Equal("2|MT|Poconé|True", String.Join("|", cidade("tipo"), cidade("UF"), cidade("cidade"), cidade("logradouro") Is Nothing))
+                            Dim desconhecido As Hashtable = f.BuscaCep("11111-111")
+                            Assert.Equal(0, desconhecido("tipo"))
+                            Assert.Equal(1, desconhecido.Count)
                         End Using
                     End Sub)
     End Sub

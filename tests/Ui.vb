@@ -99,12 +99,6 @@ Friend Class Dialogos
                    End Sub)
     End Sub
 
-    Public ReadOnly Property Pendentes As Integer
-        Get
-            Return respostas.Count
-        End Get
-    End Property
-
     Private Shared Function Campo(ByVal alvo As Object, ByVal nome As String) As Object
         Dim info As FieldInfo = alvo.GetType().GetField(nome, BindingFlags.Instance Or BindingFlags.NonPublic)
         Return If(info Is Nothing, Nothing, info.GetValue(alvo))
