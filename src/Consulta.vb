@@ -135,7 +135,7 @@ Public Class Consulta
 
                 If DadoCampo <> String.Empty Then
                     ' Labels are tried as line prefixes in this order, and the first match wins.
-                    ArrayCampos = Split("Nome|Telefone Residencial|Telefone Comercial|Ramal|Fax|Celular1|Celular2|Celular3|E-mail|Web site|FaceBook|Twitter|skyp|Endereço|Bairro|Cidade|Estado|CEP|País|Aniversário", "|")
+                    ArrayCampos = Split("Nome|Telefone Residencial|Telefone Comercial|Ramal|Fax|Celular 1|Celular 2|Celular 3|E-mail|Web site|Facebook|Twitter|Skype|Logradouro|Bairro|Cidade|Estado|CEP|País|Aniversário", "|")
 
                     For i = LBound(ArrayCampos) To UBound(ArrayCampos)
                         If InStr(DadoCampo, ArrayCampos(i)) = 1 Then
@@ -153,10 +153,9 @@ Public Class Consulta
                         DadoCampo = Replace(DadoCampo, vbLf, "")
                     Else
                         CampoSelecionado = "Observações"
-                        ' If the label is absent, InStr gives 0 and copying starts at character
-                        ' 16.
-                        SeqCampoSelecionado = InStr(.Text, "Observações:" & vbCrLf)
-                        DadoCampo = Mid(.Text, SeqCampoSelecionado + 16, .TextLength)
+                        ' The notes are the last lines, so they run from their label to the end.
+                        SeqCampoSelecionado = InStr(.Text, "Observações: " & vbCrLf)
+                        DadoCampo = Mid(.Text, SeqCampoSelecionado + 15, .TextLength)
                     End If
 
                     If ExibirDica Then

@@ -1245,7 +1245,7 @@ Public Class Principal
                     Dim legenda() As String = CampoLegenda
                     Consulta.txtConsulta.Text = ""
                     Dim valor As String = "", totalCont As Integer = 0
-                    Dim ordem() As Integer = {0, 1, 2, 19, 15, 3, 4, 5, 6, 16, 7, 17, 18, 8, 9, 10, 11, 12, 13, 14, 20}
+                    Dim ordem() As Integer = {0, 1, 2, 19, 15, 3, 4, 5, 6, 16, 7, 17, 18, 8, 9, 10, 11, 12, 13, 20, 14}
                     For y As Integer = 0 To ordem.Length - 1
                         Dim x1 As Integer = ordem(y)
                         valor = lei(x1).ToString
@@ -1520,13 +1520,13 @@ Public Class Principal
                     valor = RTrim(valor)
                     If Not valor = String.Empty Then
                         If x >= 3 And x <= 5 Then
-                            Dim valor_aux As String = Lei(x + 18).ToString
+                            Dim valor_aux As String = Trim(Lei(x + 18).ToString)
                             If Not valor_aux = String.Empty Then
                                 valor &= Space(20 - Len(valor)) & " - Operadora: " & valor_aux
                             End If
                         End If
                         str &= legenda(x) & valor
-                        If Not x = 13 Then
+                        If Not x = 20 Then
                             str &= vbNewLine
                         End If
                     End If
@@ -2137,10 +2137,10 @@ Public Class Principal
             Catch ex As Exception
                 MessageBox.Show("Houve um erro ao reproduzir o arquivo " & nome & "." & vbNewLine & "Verifique o arquivo.", "Agenda MIRIDEX Beta", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
-            If pLetra = Len(Lv1.SelectedItems(0).SubItems(SoletraColuna).Text) Then
-                Timer2.Enabled = False
-                pLetra = 0
-            End If
+        End If
+        If pLetra = Len(Lv1.SelectedItems(0).SubItems(SoletraColuna).Text) Then
+            Timer2.Enabled = False
+            pLetra = 0
         End If
     End Sub
 #End Region

@@ -55,7 +55,7 @@ Public Class ArquivoTests
         Ui.Executar(Sub()
                         Dim dialogos As New Dialogos
                         AbrirAgenda(dialogos)
-                        IncluirRegistro("Lia", "3333-4444", " ", "9999-8888", " ", " ", "lia@exemplo.com", " ", "Rua A, 1", " ", "Recife", "PERNAMBUCO", " ", "10/05", " ", " ", "lia.com.br", " ", " ", " ", " ", "TIM", " ", " ")
+                        IncluirRegistro("Lia", "3333-4444", " ", "9999-8888", "9999-7777", " ", "lia@exemplo.com", " ", "Rua A, 1", " ", "Recife", "PERNAMBUCO", " ", "10/05", "Cliente antigo", " ", "lia.com.br", " ", " ", " ", "Brasil", "TIM", " ", " ")
                         PreencherLista("Select * from Listel")
                         Principal.lv1.Items(0).Selected = True
                         Dim detalhes As String = Nothing
@@ -65,11 +65,12 @@ Public Class ArquivoTests
                                                      End Sub)
                         Chamar(Principal, "MostrarConsulta")
                         Dim celular As String = "Celular 1: 9999-8888" & Space(11) & " - Operadora: TIM"
-                        Assert.Equal(String.Join(vbNewLine, "Nome: Lia", "Telefone Residencial: 3333-4444", celular, "E-mail: lia@exemplo.com",
-                                                 "Web site: lia.com.br", "Logradouro: Rua A, 1", "Cidade: Recife", "Estado: PERNAMBUCO", "Aniversário: 10/05", ""), detalhes)
+                        ' The notes come last, on lines of their own; a blank carrier adds nothing.
+                        Dim campos As String = String.Join(vbNewLine, "Nome: Lia", "Telefone Residencial: 3333-4444", celular, "Celular 2: 9999-7777", "E-mail: lia@exemplo.com",
+                                                           "Web site: lia.com.br", "Logradouro: Rua A, 1", "Cidade: Recife", "Estado: PERNAMBUCO", "Aniversário: 10/05", "País: Brasil")
+                        Assert.Equal(campos & vbNewLine & "Observações: " & vbNewLine & "Cliente antigo", detalhes)
                         Principal.Menu.MenuItems(1).MenuItems(0).PerformClick()
-                        Assert.Equal("Agenda MIRIDEX Beta - Detalhe de contato" & vbNewLine & vbNewLine & String.Join(vbNewLine, "Nome: Lia", "Telefone Residencial: 3333-4444", celular, "E-mail: lia@exemplo.com",
-                                                 "Web site: lia.com.br", "Logradouro: Rua A, 1", "Cidade: Recife", "Estado: PERNAMBUCO", "Aniversário: 10/05"), Clipboard.GetText())
+                        Assert.Equal("Agenda MIRIDEX Beta - Detalhe de contato" & vbNewLine & vbNewLine & campos, Clipboard.GetText())
                     End Sub)
     End Sub
 

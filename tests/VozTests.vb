@@ -34,23 +34,25 @@ Public Class VozTests
     Private Shared Sub AbrirAgenda(ByVal dialogos As Dialogos)
         Iniciar(novo:=True)
         NovaAgenda(dialogos, Path.Combine(NovaPasta(), "voz.ltl"), "ana", "1")
-        IncluirRegistro("Lia", "9876-5432", " ", "9012-3456", " ", " ", "lia@exemplo.com", " ", " ", " ", " ", " ", " ", " ", " ", " ", " ", " ", " ", " ", " ", " ", " ", " ")
+        ' The phone ends in a space, which the form accepts.
+        IncluirRegistro("Lia", "9876-5432 ", " ", "9012-3456", " ", " ", "lia@exemplo.com", " ", " ", " ", " ", " ", " ", " ", "Cliente antigo" & vbCrLf & "desde 2001", " ", " ", " ", " ", " ", " ", " ", " ", " ")
         PreencherLista("Select * from Listel")
         Principal.lv1.Items(0).Selected = True
     End Sub
 
     <Fact>
-    Public Sub AltDoisNaListaLeOCelularDigitoADigito()
+    Public Sub AltUmNaListaLeOTelefoneDigitoADigitoEPara()
         Ui.Executar(Sub()
                         Dim dialogos As New Dialogos
                         AbrirAgenda(dialogos)
                         Dim voz As String = NovaVoz()
                         Principal.ActiveControl = Principal.lv1
-                        Chamar(Principal, "Principal_KeyDown", Principal, New KeyEventArgs(Keys.D2 Or Keys.Alt))
+                        Chamar(Principal, "Principal_KeyDown", Principal, New KeyEventArgs(Keys.D1 Or Keys.Alt))
                         Esperar(Principal.Timer2)
                         Dim ordem As String = Lidos(voz)
                         Directory.Delete(voz, True)
-                        Assert.Equal("9012-3456", ordem)
+                        Assert.False(Principal.Timer2.Enabled)
+                        Assert.Equal("9876-5432", ordem)
                     End Sub)
     End Sub
 
@@ -60,20 +62,24 @@ Public Class VozTests
                         Dim dialogos As New Dialogos
                         AbrirAgenda(dialogos)
                         Dim voz As String = NovaVoz()
+                        Dim copiados As New List(Of String)
                         dialogos.Janela(Of Consulta)(Sub(f)
                                                          Dim texto As String = f.txtConsulta.Text
                                                          f.txtConsulta.SelectionStart = texto.IndexOf("Telefone Residencial") + 3
                                                          Chamar(f, "txtConsulta_KeyDown", f.txtConsulta, New KeyEventArgs(Keys.Enter))
                                                          Esperar(f.Timer1)
-                                                         f.txtConsulta.SelectionStart = texto.IndexOf("E-mail") + 2
-                                                         Chamar(f, "txtConsulta_KeyDown", f.txtConsulta, New KeyEventArgs(Keys.C Or Keys.Control Or Keys.Shift))
+                                                         For Each linha As String In {"E-mail", "Celular 1", "desde"}
+                                                             f.txtConsulta.SelectionStart = texto.IndexOf(linha) + 2
+                                                             Chamar(f, "txtConsulta_KeyDown", f.txtConsulta, New KeyEventArgs(Keys.C Or Keys.Control Or Keys.Shift))
+                                                             copiados.Add(Clipboard.GetText())
+                                                         Next
                                                          f.btnCancelar.PerformClick()
                                                      End Sub)
                         Chamar(Principal, "MostrarConsulta")
                         Dim ordem As String = Lidos(voz)
                         Directory.Delete(voz, True)
                         Assert.Equal("9876-5432", ordem)
-                        Assert.Equal("lia@exemplo.com", Clipboard.GetText())
+                        Assert.Equal({"lia@exemplo.com", "9012-3456", "Cliente antigo" & vbCrLf & "desde 2001"}, copiados)
                     End Sub)
     End Sub
 End Class
