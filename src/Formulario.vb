@@ -116,6 +116,9 @@ Public Class Formulario
     ''' read for the title.
     ''' </summary>
     Private Sub Formulario_Load(sender As Object, e As System.EventArgs) Handles Me.Load
+        ' Each form shown is a new one, so it takes the groups chosen in the options here.
+        ResetaControles()
+        PosicionaControles()
 
         'Neste procedimento, verifica-se o campo Tag do form
         'Caso == 0 = EDIÇÃO
@@ -141,8 +144,11 @@ Public Class Formulario
         cbxOp1.Enabled = (txtCel1.Text <> String.Empty)
         cbxOp2.Enabled = (txtCel2.Text <> String.Empty)
         cbxOp3.Enabled = (txtCel3.Text <> String.Empty)
-        ' The birthday is day/month only; the mask supplies the slash.
+        ' The birthday is day/month only; the mask supplies the slash. Mono's mask drops the text
+        ' already there, so it is put back.
+        Dim aniversario As String = txtAniversario.Text
         txtAniversario.Mask = "##/##"
+        txtAniversario.Text = aniversario
         ' Disabled last, after every TextChanged raised during load, so the dialog always opens
         ' with saving off.
         btnOK.Enabled = False
@@ -703,8 +709,9 @@ Public Class Formulario
     ''' <summary>
     ''' False clears the text, masked and combo boxes on the form and the text and masked boxes
     ''' inside group boxes. True writes " " into those that are empty. The combos sit inside group
-    ''' boxes, where only text and masked boxes are touched, so cbxEstado is reset separately. Every
-    ''' change raises TextChanged and CheckMudancas.
+    ''' boxes, where only text and masked boxes are touched, so cbxEstado and the carriers are reset
+    ''' separately, by index too, since under Mono a new Text keeps the selection. Every change
+    ''' raises TextChanged and CheckMudancas.
     ''' </summary>
     Private Sub txtControles(ByVal acao As Boolean)
         'Desativa e Ativa controles do Formulário conforme entrada da ação
@@ -714,8 +721,13 @@ Public Class Formulario
             If TypeOf Me.Controls.Item(contador) Is System.Windows.Forms.TextBox Or TypeOf Me.Controls.Item(contador) Is System.Windows.Forms.MaskedTextBox Or TypeOf Me.Controls.Item(contador) Is System.Windows.Forms.ComboBox Then
                 If acao = False Then
                     Me.Controls.Item(contador).Text = ""
+                    cbxEstado.SelectedIndex = -1
                     cbxEstado.ResetText()
                     cbxEstado.Text = "Selecione um estado"
+                    For Each operadora As ComboBox In {cbxOp1, cbxOp2, cbxOp3}
+                        operadora.SelectedIndex = -1
+                        operadora.Text = "Selecione operadora"
+                    Next
                 Else
                     ' A single space is the stored marker for an empty field.
                     If Me.Controls.Item(contador).Text = "" Then Me.Controls.Item(contador).Text = " "
@@ -825,6 +837,10 @@ Public Class Formulario
 
     Private Sub txtObs_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtObs.LostFocus
         txtObs.Dock = DockStyle.None
+        ' Mono gives Bounds back without moving the box, so it is moved to them again.
+        Dim lugar As Rectangle = txtObs.Bounds
+        txtObs.Bounds = Rectangle.Empty
+        txtObs.Bounds = lugar
     End Sub
 
     Private Sub txtObs_TextChanged1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtObs.TextChanged

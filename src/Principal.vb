@@ -813,7 +813,8 @@ Public Class Principal
     End Sub
 
     Private Sub txtPesquisa_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPesquisa.LostFocus
-        Me.AcceptButton = Nothing
+        ' Cleared once the key is handled: Mono moves the focus to the accept button before it clicks it.
+        Me.BeginInvoke(New MethodInvoker(Sub() Me.AcceptButton = Nothing))
     End Sub
 
 

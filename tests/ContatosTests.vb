@@ -25,20 +25,28 @@ Public Class ContatosTests
                         Assert.Equal("Há um erro no preenchimento do campo E-mail!", dialogos.Mensagens.Last())
                         Assert.Equal(0L, Valor("Select Count(*) From Listel"))
                         f.txtEmail.Text = "dora@exemplo.com.br"
+                        f.cbxEstado.SelectedItem = "ACRE"
+                        f.txtCel1.Text = "9999-0000"
+                        f.cbxOp1.SelectedItem = "VIVO"
                         f.btnOK.PerformClick()
-                        Assert.Equal("Dora|3333-4444|29/02|dora@exemplo.com.br", Valor("Select Nome||'|'||Telefone||'|'||Aniversario||'|'||Email From Listel"))
+                        Assert.Equal("Dora|3333-4444|29/02|dora@exemplo.com.br|ACRE|VIVO", Valor("Select Nome||'|'||Telefone||'|'||Aniversario||'|'||Email||'|'||UF||'|'||Operadora1 From Listel"))
                         Assert.Equal(String.Empty, f.txtNome.Text)
+                        ' The next contact in the same form, with no state and no mobile, gets neither.
+                        f.txtNome.Text = "Caio"
+                        f.txtTelRes.Text = "7777-8888"
+                        f.btnOK.PerformClick()
+                        Assert.Equal(" | ", Valor("Select UF||'|'||Operadora1 From Listel Where Nome='Caio'"))
                         ' The same name again: No keeps the stored contact, Yes overwrites it.
                         f.txtNome.Text = "Dora"
                         f.txtTelRes.Text = "5555-6666"
                         dialogos.Mensagem(DialogResult.No)
                         f.btnOK.PerformClick()
-                        Assert.Equal("3333-4444", Valor("Select Telefone From Listel"))
+                        Assert.Equal("3333-4444", Valor("Select Telefone From Listel Where Nome='Dora'"))
                         dialogos.Mensagem(DialogResult.Yes)
                         f.btnOK.PerformClick()
-                        Assert.Equal("5555-6666|1", Valor("Select Telefone||'|'||Count(*) From Listel"))
+                        Assert.Equal("5555-6666|1", Valor("Select Telefone||'|'||Count(*) From Listel Where Nome='Dora'"))
                         f.btnCancelar.PerformClick()
-                        Assert.Equal({"Dora"}, Nomes())
+                        Assert.Equal({"Caio", "Dora"}, Nomes())
                         Assert.True(Principal.Visible)
                     End Sub)
     End Sub
@@ -48,7 +56,7 @@ Public Class ContatosTests
         Ui.Executar(Sub()
                         Dim dialogos As New Dialogos
                         AbrirAgenda(dialogos)
-                        Contato("Eva", email:="eva@exemplo.com")
+                        Contato("Eva", email:="eva@exemplo.com", aniversario:="15/03")
                         PreencherLista("Select * from Listel")
                         Principal.lv1.Items(0).Selected = True
                         Principal.BtnEditar.PerformClick()
@@ -61,7 +69,7 @@ Public Class ContatosTests
                         dialogos.Mensagem(DialogResult.Yes)
                         f.btnOK.PerformClick()
                         Assert.Contains("Registro Alterado com sucesso!", dialogos.Mensagens)
-                        Assert.Equal("Eva Lima|eva@exemplo.com|eva.lima|1", Valor("Select Nome||'|'||Email||'|'||FaceBook||'|'||Count(*) From Listel"))
+                        Assert.Equal("Eva Lima|eva@exemplo.com|eva.lima|15/03|1", Valor("Select Nome||'|'||Email||'|'||FaceBook||'|'||Aniversario||'|'||Count(*) From Listel"))
                         Assert.Equal({"Eva Lima"}, Nomes())
                         Assert.Equal("Eva Lima", Principal.lv1.SelectedItems(0).Text)
                     End Sub)
@@ -96,8 +104,12 @@ Public Class ContatosTests
                             Contato(nome)
                         Next
                         PreencherLista("Select * from Listel")
+                        ' One Enter in the search box searches.
+                        Principal.txtPesquisa.Focus()
+                        Application.DoEvents()
                         Principal.txtPesquisa.Text = "hel"
-                        Principal.BtnPesquisar.PerformClick()
+                        Chamar(Principal, "ProcessDialogKey", Keys.Enter)
+                        Application.DoEvents()
                         Assert.Equal({"Helena"}, Nomes())
                         Principal.txtPesquisa.Text = "xyz"
                         Principal.BtnPesquisar.PerformClick()

@@ -82,12 +82,14 @@ Public Class FerramentasTests
                         Assert.Equal("Configurações alteradas com sucesso.", dialogos.Mensagens.Last())
                         Assert.Equal("0|1|0|0|0|0|0|0|1|0 0 0 Padrao", Valor("Select Opcoes||' '||ExibirLogin||' '||ConfirmacaoSair||' '||Voz From Config"))
                     End Sub)
-        ' Read back at the next start: no login, and the contact form shows fax and birthday only.
+        ' Read back at the next start: no login, and every contact form shows fax and birthday only.
         Ui.Executar(Sub()
                         Dim dialogos As New Dialogos
                         Iniciar(novo:=False)
                         Assert.Equal(agenda, dbArquivo)
                         Assert.Equal("0|1|0|0|0|0|0|0|1|0", OpcoesExibicao)
+                        Principal.btnInserir.PerformClick()
+                        Agenda_MIRIDEX.My.MyProject.Forms.Formulario.btnCancelar.PerformClick()
                         Principal.btnInserir.PerformClick()
                         Dim f As Formulario = Agenda_MIRIDEX.My.MyProject.Forms.Formulario
                         Assert.True(f.txtFax.Visible)
