@@ -225,7 +225,7 @@ Public Class Operadoras
 
     Private Sub lvOP_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvOP.GotFocus
 
-        If lvOP.SelectedItems.Count = 0 Then
+        If lvOP.SelectedItems.Count > 0 Or lvOP.Items.Count = 0 Then
             Exit Sub
         Else
             lvOP.Items(0).Focused = True

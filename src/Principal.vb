@@ -677,6 +677,8 @@ Public Class Principal
                 Login.ShowDialog()
                 If Login.Tag = 0 Then
                     Login.Close()
+                    leitor.Close()
+                    conn1.Close()
                     Return -2
                 End If
                 Login.Close()
@@ -939,7 +941,7 @@ Public Class Principal
             If InStr(pTelevox, strTelevox) = 0 Or InStr(pTelevox, "@") = 0 Then Return -1
             ' - Remove o total de registros do final do agrupamento
             Dim Linha As Integer = InStr(StrReverse(pTelevox), "@") 'A linha final na função Reverse, representa a primeira do texto! :)
-            pTelevox = Mid(pTelevox, 1, Len(pTelevox) - (Linha + 1))
+            pTelevox = Mid(pTelevox, 1, Len(pTelevox) - Linha)
             Dim Registros() As String = Split(pTelevox, "@" & vbNewLine)
             If UBound(Registros) = 1 Then Return -1
 
@@ -1634,7 +1636,7 @@ Public Class Principal
 
                     ElseIf VerificaCampoVcf(campoV, "EMAIL:") Or _
                        VerificaCampoVcf(campoV, "EMAIL;INTERNET;ENCODING=QUOTED-PRINTABLE:") Or _
-                       VerificaCampoVcf(campoV, """EMAIL;INTERNET:") Then
+                       VerificaCampoVcf(campoV, "EMAIL;INTERNET:") Then
                         'Executa a carga do E-mail 
 
                         'En: Loading the e-mail 
@@ -1669,7 +1671,7 @@ Public Class Principal
                         'Este processo é feito para trazer os dados de determinadas variáveis 
                         'presentes 
                         If Not SegmentCount(campoV, ";") = 7 Then
-                            Dim val As String = arrVCF(f)
+                            Dim val As String = arrVCF(f + 1)
                             val = LTrim(val)
                             campoV &= val
                         End If
@@ -2450,7 +2452,7 @@ Public Class Principal
         End With
         oCdoDataStream = oCdoMessage.BodyPart.GetEncodedContentStream()
         If VarType(SourceData) = vbString Then
-            oCdoDataStream.charset = "windows-1250"
+            oCdoDataStream.charset = CharSet
             oCdoDataStream.WriteText(SourceData)
         Else
             oCdoDataStream.Type = 1

@@ -2,7 +2,8 @@
 ' can't be had here. It keeps the framework's class names, with only the members the program
 ' calls, and hands the work to SQLite through Mono.Data.Sqlite: every file opened through it
 ' (agendas, the configuration file, the country list) is an SQLite database. Only the Jet SQL
-' that SQLite refuses is translated.
+' that SQLite refuses is translated, and the text columns that CREATE TABLE and ALTER TABLE make
+' get COLLATE NOCASE, since Jet compares text without regard to case.
 Imports System.Text.RegularExpressions
 Imports Mono.Data.Sqlite
 
@@ -89,10 +90,13 @@ Namespace Global.System.Data.OleDb
 
         ''' <summary>
         ''' Jet takes several columns in one ALTER TABLE ... ADD and a "Delete*"; SQLite takes one
-        ''' column per ALTER and a plain DELETE.
+        ''' column per ALTER and a plain DELETE. Text columns compare without case, as in Jet.
         ''' </summary>
         Private Function Traduzir() As List(Of String)
             Dim sql As String = Regex.Replace(CommandText, "^\s*Delete\s*\*\s*From", "Delete From", RegexOptions.IgnoreCase)
+            If Regex.IsMatch(sql, "^\s*(CREATE|ALTER)\s+TABLE", RegexOptions.IgnoreCase) Then
+                sql = Regex.Replace(sql, "\b(varchar|text|memo)\b(\s*\(\s*\d+\s*\))?", "$0 COLLATE NOCASE", RegexOptions.IgnoreCase)
+            End If
             Dim alterar As Match = Regex.Match(sql, "^\s*ALTER\s+TABLE\s+(\S+)\s+ADD\s+(?:COLUMN\s+)?(.*)$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
             If Not alterar.Success Then Return New List(Of String) From {sql}
             Dim comandos As New List(Of String)

@@ -38,14 +38,22 @@ Public Class FerramentasTests
                         dialogos.Janela(Of Operadoras)(Sub(f)
                                                            Digitar(dialogos, "Correios")
                                                            f.btnAdicionar.PerformClick()
-                                                           Digitar(dialogos, "CLARO")
+                                                           Digitar(dialogos, "claro")
                                                            f.btnAdicionar.PerformClick()
                                                            Digitar(dialogos, "Operadora de nome longo")
                                                            f.btnAdicionar.PerformClick()
+                                                           ' Renomear edits the chosen carrier; the edit box's text then arrives.
+                                                           f.lvOP.SelectedItems.Clear()
                                                            Dim tim As ListViewItem = f.lvOP.FindItemWithText("TIM")
                                                            tim.Selected = True
-                                                           Chamar(f, "lvOP_BeforeLabelEdit", f.lvOP, New LabelEditEventArgs(tim.Index))
+                                                           f.btnRenomear.PerformClick()
                                                            Chamar(f, "lvOP_AfterLabelEdit", f.lvOP, New LabelEditEventArgs(tim.Index, "TIM BRASIL"))
+                                                           ' The carrier added in this session, shown upper-cased, renamed by its label.
+                                                           Dim correios As ListViewItem = f.lvOP.FindItemWithText("CORREIOS")
+                                                           f.lvOP.SelectedItems.Clear()
+                                                           correios.Selected = True
+                                                           Chamar(f, "lvOP_BeforeLabelEdit", f.lvOP, New LabelEditEventArgs(correios.Index))
+                                                           Chamar(f, "lvOP_AfterLabelEdit", f.lvOP, New LabelEditEventArgs(correios.Index, "PAC"))
                                                            f.lvOP.SelectedItems.Clear()
                                                            f.lvOP.FindItemWithText("VIVO").Selected = True
                                                            dialogos.Mensagem(DialogResult.Yes)
@@ -54,7 +62,7 @@ Public Class FerramentasTests
                                                        End Sub)
                         Item("Ferramentas", "Operadoras de telefonia móvel...").PerformClick()
                         Assert.Equal({"A  operadora Correiosfoi adicionada com sucesso.", "Esta operadora já está cadastrada!", "O nome da operadora deve ter no máximo 20 caracteres.", "Tem certeza que deseja remover a operadora VIVO?"}, dialogos.Mensagens.Skip(2))
-                        Assert.Equal("CLARO|Correios|NEXTEL|OI|TIM BRASIL", Valor("Select group_concat(Nome, '|') From (Select Nome From Operadoras Order By Nome)"))
+                        Assert.Equal("CLARO|NEXTEL|OI|PAC|TIM BRASIL", Valor("Select group_concat(Nome, '|') From (Select Nome From Operadoras Order By Nome)"))
                         Assert.Equal("TIM BRASIL| ", Valor("Select Operadora1||'|'||Operadora2 From Listel"))
                     End Sub)
     End Sub
