@@ -293,13 +293,12 @@ Public Class Operadoras
             Scmd.ExecuteNonQuery()
             lvOP.Refresh()
 
-            enableControls()
-
             'Verificação após a remoção
             If lvOP.Items.Count > 0 Then
                 ' Selects the first remaining carrier. An empty list leaves nothing selected.
                 lvOP.Items(0).Selected = True
             End If
+            enableControls()
             lvOP.Focus()
 
         Catch ex As Exception

@@ -586,7 +586,7 @@ Public Class Principal
             .CheckPathExists = True
             .Multiselect = True
             .InitialDirectory = CType(Environment.SpecialFolder.MyComputer, String)
-            .Filter = "Arquivos de contato de celular (*.VCF)|*.vcf"
+            .Filter = "Arquivos de contato de celular (*.VCF)|*.vcf;*.VCF"
             .FilterIndex = 0
             .DefaultExt = "*.VCF"
         End With

@@ -32,6 +32,7 @@ Public Class FerramentasTests
     Public Sub OperadorasAdicionaRenomeiaERemoveTambemNosContatos()
         Ui.Executar(Sub()
                         Dim dialogos As New Dialogos
+                        Dim ligados As Boolean
                         Iniciar(novo:=True)
                         NovaAgenda(dialogos, Path.Combine(NovaPasta(), "operadoras.ltl"), "ana", "1")
                         IncluirRegistro("Lia", "1", " ", "9", "8", " ", " ", " ", " ", " ", " ", " ", " ", " ", " ", " ", " ", " ", " ", " ", " ", "TIM", "VIVO", " ")
@@ -58,11 +59,13 @@ Public Class FerramentasTests
                                                            f.lvOP.FindItemWithText("VIVO").Selected = True
                                                            dialogos.Mensagem(DialogResult.Yes)
                                                            f.btnRemover.PerformClick()
+                                                           ligados = f.btnRenomear.Enabled And f.btnRemover.Enabled
                                                            f.btnCancelar.PerformClick()
                                                        End Sub)
                         Item("Ferramentas", "Operadoras de telefonia móvel...").PerformClick()
                         Assert.Equal({"A  operadora Correiosfoi adicionada com sucesso.", "Esta operadora já está cadastrada!", "O nome da operadora deve ter no máximo 20 caracteres.", "Tem certeza que deseja remover a operadora VIVO?"}, dialogos.Mensagens.Skip(2))
                         Assert.Equal("CLARO|NEXTEL|OI|PAC|TIM BRASIL", Valor("Select group_concat(Nome, '|') From (Select Nome From Operadoras Order By Nome)"))
+                        Assert.True(ligados)
                         Assert.Equal("TIM BRASIL| ", Valor("Select Operadora1||'|'||Operadora2 From Listel"))
                     End Sub)
     End Sub
