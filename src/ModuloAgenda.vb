@@ -88,7 +88,7 @@ Module ModuloAgenda
                 ' Shows the first of columns 1 and 2 that is not blank. A single space counts as
                 ' blank.
                 For pos = 1 To 2
-                    If dr(pos) <> "" And dr(pos).ToString <> " " Then
+                    If dr(pos).ToString <> "" And dr(pos).ToString <> " " Then
                         tel = dr(pos).ToString
                         Exit For
                     End If
@@ -104,7 +104,7 @@ Module ModuloAgenda
                 Next
                 lvi.SubItems.Add(tel)
 
-                If dr(6) = " " Then
+                If dr(6).ToString = " " Then
                     lvi.SubItems.Add(String.Empty)
                 Else
                     lvi.SubItems.Add(dr(6).ToString)
@@ -117,6 +117,7 @@ Module ModuloAgenda
             dr.Close()
             Principal.lv1.Refresh()
         Catch ex As Exception
+            If dr IsNot Nothing Then dr.Close()
             Principal.Text = ModuloAgenda.titulo
             MsgBox("Erro " + vbCrLf + ex.ToString, MsgBoxStyle.Critical, "Erro")
         End Try
@@ -636,6 +637,7 @@ Module ModuloAgenda
                 Nomevoz = dr(7)
 
             End While
+            dr.Close()
         Catch ex As Exception
             MsgBox(ex.ToString)
         End Try
@@ -646,7 +648,7 @@ Module ModuloAgenda
     ''' Doubles apostrophes so values can sit inside SQL string literals, and removes CR LF pairs.
     ''' observacao keeps its line breaks.
     ''' </summary>
-    Public Sub verificaApostrofe(ByRef nome As String, ByRef telefone As String, ByRef telefoneComercial As String, ByRef celular1 As String, ByRef celular2 As String, ByRef celular3 As String, ByRef email As String, ByRef facebook As String, ByRef endereco As String, ByRef bairro As String, ByRef cidade As String, ByRef observacao As String, ByRef fax As String, ByRef site As String, ByVal twitter As String, ByVal skype As String)
+    Public Sub verificaApostrofe(ByRef nome As String, ByRef telefone As String, ByRef telefoneComercial As String, ByRef celular1 As String, ByRef celular2 As String, ByRef celular3 As String, ByRef email As String, ByRef facebook As String, ByRef endereco As String, ByRef bairro As String, ByRef cidade As String, ByRef observacao As String, ByRef fax As String, ByRef site As String, ByRef twitter As String, ByRef skype As String)
         nome = Replace(nome, "'", "''")
         telefone = Replace(telefone, "'", "''")
         telefoneComercial = Replace(telefoneComercial, "'", "''")

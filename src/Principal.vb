@@ -619,7 +619,7 @@ Public Class Principal
                 HabilitaControles()
                 Dim msg As String = "Total de registros selecionados para importar: " & SelecionadosCont.ToString & "." & vbNewLine
                 msg &= "Total de registros importados: " & ImportadoCont.ToString & "."
-                Dim msg1 As String = vbNewLine & "Total de contatos já existentes na lista: " & (SelecionadosCont - ImportadoCont).ToString & "."
+                Dim msg1 As String = vbNewLine & "Total de contatos já existentes na lista: " & ex.ToString & "."
                 Dim msg2 As String = vbNewLine & "Total de arquivos com falha na importação: " & cancelados.ToString & "."
                 If ex > 0 Then msg &= msg1
                 If cancelados > 0 Then msg &= msg2
@@ -627,7 +627,7 @@ Public Class Principal
 
 
             Catch ex1 As Exception
-
+                MessageBox.Show("Houve um erro durante a importação dos arquivos VCF!" & vbNewLine & "Total de registros importados: " & ImportadoCont.ToString & ".", "Agenda MIRIDEX Beta", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End Try
 
         End If
@@ -1515,7 +1515,7 @@ Public Class Principal
 
 
             Do Until Lei.Read = False
-                Dim ordenar() As Integer = {0, 1, 2, 19, 15, 3, 4, 5, 6, 16, 7, 17, 18, 8, 9, 10, 11, 12, 13, 20}
+                Dim ordenar() As Integer = {0, 1, 2, 19, 15, 3, 4, 5, 6, 16, 7, 17, 18, 8, 9, 10, 11, 12, 13, 20, 14}
                 For y As Integer = 0 To ordenar.Length - 1
                     Dim x As Integer = ordenar(y)
                     valor = Lei(x).ToString
@@ -1529,7 +1529,7 @@ Public Class Principal
                             End If
                         End If
                         str &= legenda(x) & valor
-                        If Not x = 20 Then
+                        If Not x = 14 Then
                             str &= vbNewLine
                         End If
                     End If
@@ -1761,6 +1761,8 @@ Public Class Principal
             Catch ex As Exception
                 ImportarVcf = -1
             End Try
+        Else
+            ImportarVcf = -1
         End If
 
     End Function
@@ -1907,13 +1909,14 @@ Public Class Principal
         Dim contArquivos As Integer = 0
         Dim cmm As OleDb.OleDbCommand = conn.CreateCommand
         cmm.CommandText = "Select * from Listel"
+        Dim lei As OleDb.OleDbDataReader = Nothing, escritor As IO.StreamWriter = Nothing
         Try
             'Início do processamento de registros 
-            Dim lei As OleDb.OleDbDataReader = cmm.ExecuteReader()
+            lei = cmm.ExecuteReader()
             Do Until lei.Read = False
                 Dim arquivo As String = pasta & "\" & lei(0).ToString & ".VCF" 'Esse arquivo será chamado de principal
                 If IO.File.Exists(arquivo) Then IO.File.Delete(arquivo)
-                Dim escritor As New IO.StreamWriter(arquivo, True, System.Text.Encoding.Default)
+                escritor = New IO.StreamWriter(arquivo, True, System.Text.Encoding.Default)
                 Dim Campo As String = String.Empty, campoNome As String = String.Empty
                 Dim strNome As String = ";;"
                 'Montagem básica do texto 
@@ -1980,7 +1983,7 @@ Public Class Principal
                 'Correção de falhas 
                 VcfTexto &= "END:VCARD" & vbNewLine
                 If InStr(VcfTexto, ":" & vbLf) > 1 Then
-                    Replace(VcfTexto, vbLf, "")
+                    VcfTexto = Replace(VcfTexto, ":" & vbLf, ":")
                 End If
                 escritor.Write(VcfTexto)
                 escritor.Close()
@@ -1991,6 +1994,8 @@ Public Class Principal
             lei = Nothing
             Return True
         Catch exc As Exception
+            If escritor IsNot Nothing Then escritor.Close()
+            If lei IsNot Nothing Then lei.Close()
             Return False
         End Try
     End Function
@@ -2141,7 +2146,7 @@ Public Class Principal
                 MessageBox.Show("Houve um erro ao reproduzir o arquivo " & nome & "." & vbNewLine & "Verifique o arquivo.", "Agenda MIRIDEX Beta", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
-        If pLetra = Len(Lv1.SelectedItems(0).SubItems(SoletraColuna).Text) Then
+        If pLetra >= Len(Lv1.SelectedItems(0).SubItems(SoletraColuna).Text) Then
             Timer2.Enabled = False
             pLetra = 0
         End If
@@ -2197,6 +2202,7 @@ Public Class Principal
                 Loop
             Finally
                 DtR.Close()
+                cn.Close()
             End Try
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -2212,7 +2218,8 @@ Public Class Principal
         cmd.Connection = cn
         cmd.CommandText = "Select paises From paises"
 
-        Dim DtR As OleDb.OleDbDataReader = cmd.ExecuteReader()
+        ' Closing the reader closes its connection too.
+        Dim DtR As OleDb.OleDbDataReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
         Return DtR
     End Function
 

@@ -131,8 +131,8 @@ Namespace Global.System.Data.OleDb
             End Using
         End Function
 
-        Public Function ExecuteReader() As OleDbDataReader
-            Return New OleDbDataReader(Preparar(Traduzir()(0)).ExecuteReader())
+        Public Function ExecuteReader(Optional ByVal comportamento As CommandBehavior = CommandBehavior.Default) As OleDbDataReader
+            Return New OleDbDataReader(Preparar(Traduzir()(0)).ExecuteReader(comportamento))
         End Function
     End Class
 

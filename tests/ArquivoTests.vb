@@ -68,7 +68,8 @@ Public Class ArquivoTests
                         ' The notes come last, on lines of their own; a blank carrier adds nothing.
                         Dim campos As String = String.Join(vbNewLine, "Nome: Lia", "Telefone Residencial: 3333-4444", celular, "Celular 2: 9999-7777", "E-mail: lia@exemplo.com",
                                                            "Web site: lia.com.br", "Logradouro: Rua A, 1", "Cidade: Recife", "Estado: PERNAMBUCO", "Aniversário: 10/05", "País: Brasil")
-                        Assert.Equal(campos & vbNewLine & "Observações: " & vbNewLine & "Cliente antigo", detalhes)
+                        campos &= vbNewLine & "Observações: " & vbNewLine & "Cliente antigo"
+                        Assert.Equal(campos, detalhes)
                         Principal.Menu.MenuItems(1).MenuItems(0).PerformClick()
                         Assert.Equal("Agenda MIRIDEX Beta - Detalhe de contato" & vbNewLine & vbNewLine & campos, Clipboard.GetText())
                     End Sub)

@@ -76,6 +76,20 @@ Public Class ContatosTests
     End Sub
 
     <Fact>
+    Public Sub ListaMostraContatosComCamposNulos()
+        Ui.Executar(Sub()
+                        Dim dialogos As New Dialogos
+                        AbrirAgenda(dialogos)
+                        ' An agenda's row may hold nulls where the program writes a blank.
+                        Valor("Insert Into Listel (Nome, Celular1) Values ('Ivo', '9999-0000')")
+                        Contato("Lia")
+                        PreencherLista("Select * from Listel")
+                        Assert.Equal({"Ivo||9999-0000|", "Lia|1111-2222||"}, Principal.lv1.Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(c) c.Text))).ToArray())
+                        Assert.DoesNotContain(dialogos.Mensagens, Function(m) m.StartsWith("Erro"))
+                    End Sub)
+    End Sub
+
+    <Fact>
     Public Sub RemoverPedeConfirmacao()
         Ui.Executar(Sub()
                         Dim dialogos As New Dialogos

@@ -53,6 +53,18 @@ Public Class VozTests
                         Directory.Delete(voz, True)
                         Assert.False(Principal.Timer2.Enabled)
                         Assert.Equal("9876-5432", ordem)
+                        ' A shorter phone chosen while one is read ends the reading too.
+                        Contato("Rui", "12")
+                        PreencherLista("Select * from Listel")
+                        Principal.lv1.Items(0).Selected = True
+                        Chamar(Principal, "Principal_KeyDown", Principal, New KeyEventArgs(Keys.D1 Or Keys.Alt))
+                        For vez As Integer = 1 To 4
+                            Chamar(Principal, "Timer2_Tick", Principal.Timer2, EventArgs.Empty)
+                        Next
+                        Principal.lv1.Items(0).Selected = False
+                        Principal.lv1.Items(1).Selected = True
+                        Chamar(Principal, "Timer2_Tick", Principal.Timer2, EventArgs.Empty)
+                        Assert.False(Principal.Timer2.Enabled)
                     End Sub)
     End Sub
 
