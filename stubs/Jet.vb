@@ -132,15 +132,18 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Public Function ExecuteReader(Optional ByVal comportamento As CommandBehavior = CommandBehavior.Default) As OleDbDataReader
-            Return New OleDbDataReader(Preparar(Traduzir()(0)).ExecuteReader(comportamento))
+            Dim comando As SqliteCommand = Preparar(Traduzir()(0))
+            Return New OleDbDataReader(comando.ExecuteReader(comportamento), comando)
         End Function
     End Class
 
     Public Class OleDbDataReader
         Private ReadOnly leitor As SqliteDataReader
+        Private ReadOnly comando As SqliteCommand
 
-        Friend Sub New(ByVal leitor As SqliteDataReader)
+        Friend Sub New(ByVal leitor As SqliteDataReader, ByVal comando As SqliteCommand)
             Me.leitor = leitor
+            Me.comando = comando
         End Sub
 
         Default Public ReadOnly Property Item(ByVal indice As Integer) As Object
@@ -159,8 +162,10 @@ Namespace Global.System.Data.OleDb
             Return leitor.Read()
         End Function
 
+        ''' <summary>The command goes too: SQLite keeps the file open while one is left.</summary>
         Public Sub Close()
             leitor.Close()
+            comando.Dispose()
         End Sub
     End Class
 End Namespace
