@@ -108,7 +108,7 @@ Public Class Consulta
                             Principal.MostrarToolTip("Agenda MIRIDEX Beta", "Ligando para " & auxNome & "via Skype.", btnCancelar) : Principal.tt.RemoveAll()
                         End If
                     Catch ex As Exception
-
+                        MessageBox.Show("Houve um erro ao tentar chamar o contato no Skype", "Agenda MIRIDEX Beta", MessageBoxButtons.OK)
                     End Try
 
                 ElseIf Pos >= 1 And Pos <= 6 Then

@@ -20,7 +20,7 @@ Public Class Creditos
         Me.Height = Me.Height + 200
         txtCreditos.Text = txtCreditos.Text & vbCrLf
         txtCreditos.Text = txtCreditos.Text & vbCrLf
-        txtCreditos.Text = "            Colaboradores"
+        txtCreditos.Text = txtCreditos.Text & "            Colaboradores"
         txtCreditos.Text = txtCreditos.Text & vbCrLf & "Ana Pereira"
         txtCreditos.Text = txtCreditos.Text & vbCrLf & "Bruno Costa"
         txtCreditos.Text = txtCreditos.Text & vbCrLf & "Carla Mendes"

@@ -378,7 +378,7 @@ Public Class Formulario
     Private Sub Alteracao(ByVal nome As String, ByVal cep As String, ByVal aniversario As String, ByVal estado As String, ByVal pais As String, ByVal op1 As String, ByVal op2 As String, ByVal op3 As String)
         Dim retorno As Boolean
         ' Set before the update, so the caller can find the contact under its new name in the
-        ' refreshed list.
+        ' refreshed list. A failed update leaves the list as it was, so the old name is kept.
         ultAdicao = txtNome.Text
         ' Writes a single space into every empty text box before the values are read, so blank
         ' fields are stored as " ". RetirarVazios strips that space again when the record is next
@@ -397,7 +397,8 @@ Public Class Formulario
             Principal.lv1.Items.Clear()
             PreencherLista("Select * From Listel")
             MessageBox.Show("Registro Alterado com sucesso!", "Agenda MIRIDEX Beta", MessageBoxButtons.OK, MessageBoxIcon.Information)
-
+        Else
+            ultAdicao = nome
         End If
 
 
@@ -885,9 +886,9 @@ Public Class Formulario
             MessageBox.Show("Atenção! No campo aniversário, dia e mês devem ter dois caracteres.", "Agenda MIRIDEX Beta", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return False
         End If
-        ' Implicit String to Byte conversion; "08" becomes 8.
-        dia = textoDia
-        mes = textoMes
+        ' "08" becomes 8; a day or month left blank becomes 0, which the check below refuses.
+        dia = Val(textoDia)
+        mes = Val(textoMes)
         If dia < 1 Or dia > 31 Or (mes < 1 Or mes > 12) Then
             MessageBox.Show("Data de aniversário inválida!" & vbNewLine & "Valores para dia ou mês incorretos.", "Agenda MIRIDEX Beta", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return False
@@ -1100,7 +1101,7 @@ Public Class Formulario
         CheckMudancas()
     End Sub
     Private Function CheckEmail(ByVal emailAddress As String) As Boolean
-        Dim pattern As String = "^[a-zA-Z][\w\.-]*[a-zA-Z0-9]@[a-zA-Z0-9][\w\.-]*[a-zA-Z0-9]\.[a-zA-Z][a-zA-Z\.]*[a-zA-Z]$"
+        Dim pattern As String = "^[a-zA-Z0-9]([\w\.+-]*[a-zA-Z0-9])?@[a-zA-Z0-9][\w\.-]*[a-zA-Z0-9]\.[a-zA-Z][a-zA-Z\.]*[a-zA-Z]$"
         Dim emailAddressMatch = System.Text.RegularExpressions.Regex.Match(emailAddress, pattern)
         ' A blank or the single-space placeholder counts as valid, so the e-mail field is
         ' optional.

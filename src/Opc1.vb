@@ -1,9 +1,11 @@
 Imports System.Data.OleDb
 Public Class Opc1
     ''' <summary>
-    ''' The list is rebuilt from OpcoesExibicao on every activation, not only on first show.
+    ''' The list is built from OpcoesExibicao on the first activation; later activations keep the
+    ''' checks the user made.
     ''' </summary>
     Private Sub Opc1_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
+        If lvCampos.Items.Count > 0 Then Exit Sub
         Dim campos(9) As String
         campos(0) = "Telefone Comercial"
         campos(1) = "Fax"
@@ -134,8 +136,8 @@ Public Class Opc1
             Dim consulta2 As String = "Update Config Set Opcoes=" & opcoes & "', alertaAniversario ='" & valorAlerta & "', ExibirBalao='" & valorDica & "', ConfirmacaoAlteracao='" & valorAlteracao & "', ConfirmacaoRemocao='" & valorRemocao & "', ExibirLogin='" & valorLogon & "', ConfirmacaoSair='" & valorSair & "', Voz= ?"
             C2.CommandText = consulta2
             C2.Parameters.AddWithValue("@Voz", Convert.ToString(cmbVoz.SelectedItem))
-            ' The globals above are already assigned when this runs. They are not restored if it
-            ' throws, and the exception is swallowed, so the dialog closes without a message.
+            ' The globals above are already assigned when this runs. If it throws, the error is
+            ' shown and they are read back from Config.
             Try
                 C2.ExecuteNonQuery()
                 Nomevoz = CStr(cmbVoz.SelectedItem)
@@ -143,6 +145,8 @@ Public Class Opc1
                 PosicionaControles()
                 MessageBox.Show("Configurações alteradas com sucesso.", "Agenda MIRIDEX Beta", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Catch ex As Exception
+                MsgBox(ex.ToString)
+                ObterConfiguracao()
             End Try
         End If
         Me.Close()

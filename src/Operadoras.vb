@@ -52,7 +52,9 @@ Public Class Operadoras
                 lviOP.Text = rOP.Item(0).ToString
                 lvOP.Items.Add(lviOP)
             Loop
+            rOP.Close()
         Catch exc As Exception
+            MessageBox.Show(exc.ToString)
         End Try
 
         ' The order of these items sets the indexes 0, 1 and 2 that cMenu_PopUp enables and
@@ -169,9 +171,10 @@ Public Class Operadoras
         novoNome = LTrim(novoNome)
 
         'Verifica se o usuário deixou a string vazia
-        If novoNome = String.Empty Then
+        If novoNome = String.Empty Or Len(novoNome) > 20 Or (OperadoraExiste(novoNome) And UCase(novoNome) <> UCase(nomeAnterior)) Then
             ' Cancelling puts the old label back and skips every database update. A blank or
-            ' all-space name therefore never reaches the tables.
+            ' all-space name, one over 20 characters or another carrier's name therefore never
+            ' reaches the tables.
             e.CancelEdit = True
             Exit Sub
         End If
@@ -306,6 +309,10 @@ Public Class Operadoras
             MsgBox(ex.ToString)
         End Try
 
+    End Sub
+
+    Private Sub lvOP_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvOP.SelectedIndexChanged
+        enableControls()
     End Sub
 
     Private Sub enableControls()

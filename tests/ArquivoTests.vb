@@ -136,7 +136,7 @@ Public Class ArquivoTests
                         Principal.Menu.MenuItems(4).MenuItems(1).PerformClick()
                         Dim info = Agenda_MIRIDEX.My.MyProject.Application.Info
                         Assert.Equal(info.Title & "|Versão " & info.Version.ToString, titulo)
-                        Assert.StartsWith("            Colaboradores", creditos)
+                        Assert.StartsWith(vbCrLf & vbCrLf & "            Colaboradores", creditos)
                     End Sub)
     End Sub
 End Class

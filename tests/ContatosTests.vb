@@ -19,6 +19,9 @@ Public Class ContatosTests
                         f.txtAniversario.Text = "31/04"
                         f.btnOK.PerformClick()
                         Assert.Contains("Data de aniversário inválida!" & vbNewLine & "O mês de Abril não tem 31 dias.", dialogos.Mensagens)
+                        f.txtAniversario.Text = "  /05"
+                        f.btnOK.PerformClick()
+                        Assert.Contains("Data de aniversário inválida!" & vbNewLine & "Valores para dia ou mês incorretos.", dialogos.Mensagens)
                         f.txtAniversario.Text = "29/02"
                         f.txtEmail.Text = "dora@"
                         f.btnOK.PerformClick()
@@ -71,6 +74,15 @@ Public Class ContatosTests
                         Assert.Contains("Registro Alterado com sucesso!", dialogos.Mensagens)
                         Assert.Equal("Eva Lima|eva@exemplo.com|eva.lima|15/03|1", Valor("Select Nome||'|'||Email||'|'||FaceBook||'|'||Aniversario||'|'||Count(*) From Listel"))
                         Assert.Equal({"Eva Lima"}, Nomes())
+                        Assert.Equal("Eva Lima", Principal.lv1.SelectedItems(0).Text)
+                        ' An update that fails leaves the contact listed and chosen under its old name.
+                        Principal.BtnEditar.PerformClick()
+                        f = Agenda_MIRIDEX.My.MyProject.Forms.Formulario
+                        f.txtNome.Text = "Eva Souza"
+                        Valor("Alter Table Listel Rename To Contatos")
+                        dialogos.Mensagem(DialogResult.Yes)
+                        f.btnOK.PerformClick()
+                        Assert.StartsWith("Erro", dialogos.Mensagens.Last())
                         Assert.Equal("Eva Lima", Principal.lv1.SelectedItems(0).Text)
                     End Sub)
     End Sub

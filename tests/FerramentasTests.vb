@@ -60,6 +60,9 @@ Public Class FerramentasTests
                                                            dialogos.Mensagem(DialogResult.Yes)
                                                            f.btnRemover.PerformClick()
                                                            ligados = f.btnRenomear.Enabled And f.btnRemover.Enabled
+                                                           ' With no carrier chosen, neither button stays on.
+                                                           f.lvOP.SelectedItems.Clear()
+                                                           ligados = ligados And Not (f.btnRenomear.Enabled Or f.btnRemover.Enabled)
                                                            f.btnCancelar.PerformClick()
                                                        End Sub)
                         Item("Ferramentas", "Operadoras de telefonia móvel...").PerformClick()
@@ -92,6 +95,16 @@ Public Class FerramentasTests
                         Item("Ferramentas", "Opções").PerformClick()
                         Assert.Equal("Configurações alteradas com sucesso.", dialogos.Mensagens.Last())
                         Assert.Equal("0|1|0|0|0|0|0|0|1|0 0 0 Padrao", Valor("Select Opcoes||' '||ExibirLogin||' '||ConfirmacaoSair||' '||Voz From Config"))
+                        ' A save that fails is shown, and the options stay as stored.
+                        Valor("Alter Table Config Rename Column Voz To Som")
+                        dialogos.Janela(Of Opc1)(Sub(f)
+                                                     f.chksair.Checked = True
+                                                     f.btnOk.PerformClick()
+                                                 End Sub)
+                        Item("Ferramentas", "Opções").PerformClick()
+                        Assert.Contains("Voz", dialogos.Mensagens.Last())
+                        Assert.False(confirmacaoSair)
+                        Valor("Alter Table Config Rename Column Som To Voz")
                     End Sub)
         ' Read back at the next start: no login, and every contact form shows fax and birthday only.
         Ui.Executar(Sub()
