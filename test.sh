@@ -15,5 +15,9 @@ xvfb-run -a -s "-screen 0 1280x1024x24" mono "$saida/xunit.console.exe" "$saida/
   -noappdomain -parallel none -xml "$HOME/resultado.xml" "$@" || status=$?
 if [ -f "$HOME/resultado.xml" ]; then
   grep -o '<assembly [^>]*>' "$HOME/resultado.xml" | sed -E 's/.* passed="([0-9]+)" failed="([0-9]+)" skipped="([0-9]+)".*/xunit: \1 passed, \2 failed, \3 skipped/'
+else
+  # The program's own End stops the runner before it writes its results.
+  echo "xunit: the runner ended before writing its results" >&2
+  status=1
 fi
 exit $status

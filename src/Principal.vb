@@ -716,6 +716,7 @@ Public Class Principal
     End Function
 
     Private Sub MenuSair_click()
+        If confirmacaoSair AndAlso MessageBox.Show("Tem certeza que deseja fechar a Agenda MIRIDEX Beta?", "Agenda MIRIDEX Beta", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.Yes Then Exit Sub
         If conn.State = ConnectionState.Open Then conn.Close()
         End
     End Sub
