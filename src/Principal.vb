@@ -716,9 +716,8 @@ Public Class Principal
     End Function
 
     Private Sub MenuSair_click()
-        If confirmacaoSair AndAlso MessageBox.Show("Tem certeza que deseja fechar a Agenda MIRIDEX Beta?", "Agenda MIRIDEX Beta", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.Yes Then Exit Sub
-        If conn.State = ConnectionState.Open Then conn.Close()
-        End
+        ' The Sair button asks for the confirmation the options set, closes the agenda and ends.
+        BtnSair_Click(Nothing, EventArgs.Empty)
     End Sub
 
 #End Region
