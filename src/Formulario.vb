@@ -88,9 +88,9 @@ Public Class Formulario
                 'Pega a sigla do estado (ex. sp,es,rj), converte em estado nomeado por extenso e seleciona no combobox
                 Dim NomeEst As String = EnderecoCEP("UF")
                 ' The UF is searched first among the abbreviations and then among the full names.
-                ' This relies on SiglaEsttados and NomeEstados holding the same state at the same
+                ' This relies on SiglaEstados and NomeEstados holding the same state at the same
                 ' position.
-                Dim siglaEstado As Integer = Array.IndexOf(Of String)(SiglaEsttados, NomeEst, 0)
+                Dim siglaEstado As Integer = Array.IndexOf(Of String)(SiglaEstados, NomeEst, 0)
                 Dim indEst As Integer = Array.IndexOf(Of String)(NomeEstados, NomeEst, 0)
                 If siglaEstado >= 0 Then
                     NomeEst = NomeEstados(siglaEstado)

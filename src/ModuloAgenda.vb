@@ -25,11 +25,11 @@ Module ModuloAgenda
     Public dbArquivo As String
 
     ''' <summary>
-    ''' Parallel to SiglaEsttados by index, so both arrays must keep the same order and the same 27
+    ''' Parallel to SiglaEstados by index, so both arrays must keep the same order and the same 27
     ''' entries. For example, index 25 pairs "SÃO PAULO" with "SP".
     ''' </summary>
     Public NomeEstados() As String = New String() {"ACRE", "ALAGOAS", "AMAZONAS", "AMAPÁ", "BAHIA", "CEARÁ", "DISTRITO FEDERAL", "ESPÍRITO SANTO", "GOIÁS", "MARANHÃO", "MATO GROSSO", "MATOGROSSO DO SUL", "MINAS GERAIS", "PARÁ", "PARAÍBA", "PARANÁ", "PERNAMBUCO", "PIAUÍ", "RIO DE JANEIRO", "RIO GRANDE DO NORTE", "RIO GRANDE DO SUL", "RONDÔNIA", "RORAIMA", "SANTA CATARINA", "SERGIPE", "SÃO PAULO", "TOCANTINS"}
-    Public SiglaEsttados() As String = New String() {"AC", "AL", "AM", "AP", "BA", "CE", "DF", "ES", "GO", "MA", "MT", "MS", "MG", "PA", "PB", "PR", "PE", "PI", "RJ", "RN", "RS", "RO", "RR", "SC", "SE", "SP", "TO"}
+    Public SiglaEstados() As String = New String() {"AC", "AL", "AM", "AP", "BA", "CE", "DF", "ES", "GO", "MA", "MT", "MS", "MG", "PA", "PB", "PR", "PE", "PI", "RJ", "RN", "RS", "RO", "RR", "SC", "SE", "SP", "TO"}
 
     Public dadosCombo() As String
     ''' <summary>

@@ -1698,7 +1698,7 @@ Public Class Principal
                         Pais = paisEncontrado
                         leitPais.Close() 'Fecha conexão 
                         'Atua no estado. Procura o estado 
-                        Dim inSigla As Integer = Array.IndexOf(SiglaEsttados, Estado, 0)
+                        Dim inSigla As Integer = Array.IndexOf(SiglaEstados, Estado, 0)
                         Dim inEstados As Integer = Array.IndexOf(NomeEstados, Estado, 0)
                         If inSigla >= 0 Then
                             Estado = NomeEstados(inSigla)
