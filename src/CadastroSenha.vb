@@ -3,7 +3,7 @@ Imports System.Data.OleDb
 
 Public Class CadastroSenha
 
-    Private Sub OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         'verificando o número de caracteres da senha para evitar erro com o tamanho do campo 
         If txtSenha1.Text.Length > 10 Then
             txtSenha1.Clear()
@@ -58,7 +58,7 @@ Public Class CadastroSenha
 
     End Sub
 
-    Private Sub Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancelar.Click
+    Private Sub btnCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancelar.Click
         Principal.Tag = 0
         Me.Close()
     End Sub

@@ -852,7 +852,7 @@ Public Class Formulario
         CheckMudancas()
     End Sub
 
-    Private Sub GroupBox2_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles grpEndereco.Enter
+    Private Sub grpEndereco_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles grpEndereco.Enter
 
     End Sub
 
@@ -1030,11 +1030,11 @@ Public Class Formulario
         End Try
     End Function
 
-    Private Sub lblRamal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbRamal.Click
+    Private Sub lbRamal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbRamal.Click
 
     End Sub
 
-    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxPais.SelectedIndexChanged
+    Private Sub cbxPais_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxPais.SelectedIndexChanged
         CheckMudancas()
     End Sub
 

@@ -64,7 +64,7 @@ Public Class Opc1
         Me.Dispose()
     End Sub
 
-    Private Sub btnOk_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOk.Click
+    Private Sub btnOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOk.Click
         Dim valorAlerta As String
         ' The leading apostrophe opens the SQL string literal for Opcoes in the update below. It
         ' is stripped before comparing or storing, so checked, unchecked, checked gives "'1|0|1"
