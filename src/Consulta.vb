@@ -37,10 +37,10 @@ Public Class Consulta
     End Sub
 
     Private Sub txtConsulta_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtConsulta.KeyDown
-        Dim myStrArray() As String
+        Dim linhas() As String
         Dim NomesCampos() As String
         Dim vPosicao As Integer
-        Dim ArrayCampos(), CampoSelecionado, WebSite, DadoCampo As String, Pos As Integer
+        Dim ArrayCampos(), CampoSelecionado, endereco, DadoCampo As String, Pos As Integer
         Dim i As Integer
         Dim Valor As String
 
@@ -59,39 +59,39 @@ Public Class Consulta
                 Valor = .Text
                 ' Lines stay in step with the caret index only while no value contains "|".
                 Valor = Replace(Valor, vbCrLf, "|")
-                myStrArray = Split(Valor, "|")
+                linhas = Split(Valor, "|")
 
                 vPosicao = UBound(Split(.Text.Substring(0, .SelectionStart), vbCrLf))
-                CampoSelecionado = myStrArray(vPosicao)
+                CampoSelecionado = linhas(vPosicao)
 
                 ' "Celular 1: 555" gives "Celular 1:", index 2, so Pos is 3. No colon or no match
                 ' gives IndexOf -1, so Pos is 0.
                 Pos = Array.IndexOf(ArrayCampos, Mid(CampoSelecionado, 1, InStr(CampoSelecionado, ":")), 0) + 1
 
                 If InStr(CampoSelecionado, "Web site:") Then
-                    WebSite = Mid(CampoSelecionado, InStr(CampoSelecionado, ": ") + 2)
+                    endereco = Mid(CampoSelecionado, InStr(CampoSelecionado, ": ") + 2)
                     Try
                         If ExibirDica Then
                             Principal.tt.RemoveAll()
                             If ExibirDica Then
-                                Principal.MostrarToolTip("Agenda MIRIDEX Beta", "abrindo página " & WebSite, btnCancelar) : Principal.tt.RemoveAll()
+                                Principal.MostrarToolTip("Agenda MIRIDEX Beta", "abrindo página " & endereco, btnCancelar) : Principal.tt.RemoveAll()
                             End If
                         End If
 
-                        Process.Start(WebSite)
+                        Process.Start(endereco)
                     Catch ex As Exception
                         MessageBox.Show("Houve um erro ao tentar abrir o Navegador padrão do Windows." & vbLf & "Verifique se o  endereço do site foi digitado corretamente.", "Agenda MIRIDEX Beta", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Try
 
                 ElseIf InStr(CampoSelecionado, "E-mail") Then
-                    WebSite = Mid(CampoSelecionado, InStr(CampoSelecionado, " ") + 1)
+                    endereco = Mid(CampoSelecionado, InStr(CampoSelecionado, " ") + 1)
                     Try
                         If ExibirDica Then
                             If ExibirDica Then
                                 Principal.MostrarToolTip("Agenda MIRIDEX Beta", "Abrindo cliente de E-mail para enviar uma mensagem", btnCancelar) : Principal.tt.RemoveAll()
                             End If
                         End If
-                        Process.Start("mailto:" & WebSite)
+                        Process.Start("mailto:" & endereco)
                     Catch ex As Exception
                         MessageBox.Show("Houve um erro ao tentar abrir o cliente de E-mail padrão do Windows.", "Agenda MIRIDEX Beta", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Try
@@ -100,10 +100,10 @@ Public Class Consulta
                     ' Reached only for a "skype:" line when the client exists under Program Files.
                     ' The name comes from the first line.
                     Dim auxNome As String
-                    auxNome = Replace(myStrArray(0), "Nome:", String.Empty)
-                    WebSite = Mid(CampoSelecionado, InStr(CampoSelecionado, " ") + 1)
+                    auxNome = Replace(linhas(0), "Nome:", String.Empty)
+                    endereco = Mid(CampoSelecionado, InStr(CampoSelecionado, " ") + 1)
                     Try
-                        Process.Start("callto:" & WebSite)
+                        Process.Start("callto:" & endereco)
                         If ExibirDica Then
                             Principal.MostrarToolTip("Agenda MIRIDEX Beta", "Ligando para " & auxNome & "via Skype.", btnCancelar) : Principal.tt.RemoveAll()
                         End If
@@ -128,10 +128,10 @@ Public Class Consulta
             With Me.txtConsulta
                 Valor = .Text
                 Valor = Replace(Valor, vbCrLf, "|")
-                myStrArray = Split(Valor, "|")
+                linhas = Split(Valor, "|")
 
                 vPosicao = UBound(Split(.Text.Substring(0, .SelectionStart), vbCrLf))
-                DadoCampo = myStrArray(vPosicao)
+                DadoCampo = linhas(vPosicao)
 
                 If DadoCampo <> String.Empty Then
                     ' Labels are tried as line prefixes in this order, and the first match wins.

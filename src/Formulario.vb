@@ -90,10 +90,10 @@ Public Class Formulario
                 ' The UF is searched first among the abbreviations and then among the full names.
                 ' This relies on SiglaEstados and NomeEstados holding the same state at the same
                 ' position.
-                Dim siglaEstado As Integer = Array.IndexOf(Of String)(SiglaEstados, NomeEst, 0)
+                Dim indSigla As Integer = Array.IndexOf(Of String)(SiglaEstados, NomeEst, 0)
                 Dim indEst As Integer = Array.IndexOf(Of String)(NomeEstados, NomeEst, 0)
-                If siglaEstado >= 0 Then
-                    NomeEst = NomeEstados(siglaEstado)
+                If indSigla >= 0 Then
+                    NomeEst = NomeEstados(indSigla)
                 Else
                     If indEst >= 0 Then
                         NomeEst = NomeEstados(indEst)
@@ -296,10 +296,10 @@ Public Class Formulario
             Principal.Show()
             ' The list was rebuilt inside Alteracao, so the item is found again by the name kept
             ' in ultAdicao.
-            Dim lsv1 As ListViewItem = Principal.lv1.FindItemWithText(ultAdicao)
-            Principal.lv1.Items(lsv1.Index).Focused = True
-            Principal.lv1.Items(lsv1.Index).Selected = True
-            lsv1 = Nothing
+            Dim li As ListViewItem = Principal.lv1.FindItemWithText(ultAdicao)
+            Principal.lv1.Items(li.Index).Focused = True
+            Principal.lv1.Items(li.Index).Selected = True
+            li = Nothing
         Else
             Adicao(cep, aniversario, estado, pais, op1, op2, op3)
         End If

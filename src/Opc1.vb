@@ -130,16 +130,15 @@ Public Class Opc1
                 valorSair = "0"
                 confirmacaoSair = False
             End If
-            Dim C2 = conn.CreateCommand()
+            Dim comando = conn.CreateCommand()
             ' Config is updated with no WHERE, so every row gets these values. Voz goes through
             ' the positional "?" parameter, since OleDb binds by order, not by name.
-            Dim consulta2 As String = "Update Config Set Opcoes=" & opcoes & "', alertaAniversario ='" & valorAlerta & "', ExibirBalao='" & valorDica & "', ConfirmacaoAlteracao='" & valorAlteracao & "', ConfirmacaoRemocao='" & valorRemocao & "', ExibirLogin='" & valorLogon & "', ConfirmacaoSair='" & valorSair & "', Voz= ?"
-            C2.CommandText = consulta2
-            C2.Parameters.AddWithValue("@Voz", Convert.ToString(cmbVoz.SelectedItem))
+            comando.CommandText = "Update Config Set Opcoes=" & opcoes & "', alertaAniversario ='" & valorAlerta & "', ExibirBalao='" & valorDica & "', ConfirmacaoAlteracao='" & valorAlteracao & "', ConfirmacaoRemocao='" & valorRemocao & "', ExibirLogin='" & valorLogon & "', ConfirmacaoSair='" & valorSair & "', Voz= ?"
+            comando.Parameters.AddWithValue("@Voz", Convert.ToString(cmbVoz.SelectedItem))
             ' The globals above are already assigned when this runs. If it throws, the error is
             ' shown and they are read back from Config.
             Try
-                C2.ExecuteNonQuery()
+                comando.ExecuteNonQuery()
                 Nomevoz = CStr(cmbVoz.SelectedItem)
                 ResetaControles()
                 PosicionaControles()
@@ -154,16 +153,15 @@ Public Class Opc1
     End Sub
 
     Public Sub AtualizaVoz(ByVal nome As String)
-        Dim C2 = conn.CreateCommand()
+        Dim comando = conn.CreateCommand()
         ' The new voice binds to the first "?" and the current one to the second, so the
         ' AddWithValue order must stay. Only rows still holding Nomevoz are changed, and Nothing
         ' is sent as "".
-        Dim consulta2 As String = "Update Config Set Voz=? where Voz=?"
-        C2.CommandText = consulta2
-        C2.Parameters.AddWithValue("@VozNova", If(nome, ""))
-        C2.Parameters.AddWithValue("@VozAtual", If(Nomevoz, ""))
+        comando.CommandText = "Update Config Set Voz=? where Voz=?"
+        comando.Parameters.AddWithValue("@VozNova", If(nome, ""))
+        comando.Parameters.AddWithValue("@VozAtual", If(Nomevoz, ""))
         Try
-            C2.ExecuteNonQuery()
+            comando.ExecuteNonQuery()
             Nomevoz = nome
         Catch ex As Exception
             MsgBox(ex.ToString)

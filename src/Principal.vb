@@ -354,8 +354,8 @@ Public Class Principal
 
     Private Sub menuNovo_click()
         'Declara um componente para chamar a caixa de diálogo Salvar 
-        Dim X As New System.Windows.Forms.SaveFileDialog
-        With X
+        Dim dialogo As New System.Windows.Forms.SaveFileDialog
+        With dialogo
             .DefaultExt = "*.ltl"
             .Filter = "Arquivos de agenda (*.ltl)|*.ltl"
             .InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Agenda MIRIDEX - Agendas"
@@ -364,18 +364,18 @@ Public Class Principal
         End With
 
         'Testa se foi dado um nome para a base de dados
-        If X.FileName = "" Then Exit Sub
+        If dialogo.FileName = "" Then Exit Sub
         If Not conn.State = ConnectionState.Closed Then conn.Close()
-        If System.IO.File.Exists(X.FileName) Then IO.File.Delete(X.FileName)
+        If System.IO.File.Exists(dialogo.FileName) Then IO.File.Delete(dialogo.FileName)
         'Cria o arquivo da nova agenda 
-        If CriarNovoArquivo(X.FileName) Then
+        If CriarNovoArquivo(dialogo.FileName) Then
             CadastroSenha.ShowDialog()
             CadastroSenha.Close()
             If Me.Tag <> 1 Then
                 Me.Tag = -1
                 If Not conn.State = ConnectionState.Closed Then
                     conn.Close() 'O arquivo já terá sido criado, deve remove-lo 
-                    IO.File.Delete(X.FileName)
+                    IO.File.Delete(dialogo.FileName)
                 End If
                 confirmacaoSair = False
                 HabilitaControles()
@@ -385,12 +385,12 @@ Public Class Principal
             Me.Tag = -1
             TotalLinhas = 0
             Lv1.Items.Clear()
-            dbArquivo = X.FileName
+            dbArquivo = dialogo.FileName
             TrocarUltArq(dbArquivo)
             ObterConfiguracao()
             LocalizaVozes()
-            MessageBox.Show("Agenda " & System.IO.Path.GetFileName(X.FileName) & " foi criada com sucesso")
-            Me.Text = "Agenda MIRIDEX Beta - " & System.IO.Path.GetFileName(X.FileName)
+            MessageBox.Show("Agenda " & System.IO.Path.GetFileName(dialogo.FileName) & " foi criada com sucesso")
+            Me.Text = "Agenda MIRIDEX Beta - " & System.IO.Path.GetFileName(dialogo.FileName)
             If ExibirDica Then
                 MostrarToolTip("Atenção!", "Não há registros cadastrados.", StatusBar1)
                 tt.RemoveAll()
@@ -404,7 +404,7 @@ Public Class Principal
             End If
         End If
         HabilitaControles()
-        X.Dispose()
+        dialogo.Dispose()
 
     End Sub
 
@@ -536,8 +536,8 @@ Public Class Principal
     Private Sub menuImportar_click()
 
         'Declara um componente para chamar a caixa de diálogo Abrir
-        Dim X As New System.Windows.Forms.OpenFileDialog
-        With X
+        Dim dialogo As New System.Windows.Forms.OpenFileDialog
+        With dialogo
             .DefaultExt = "*.ltl"
             .Filter = "Arquivos de agenda (*.ltl)|*.ltl|Todos os arquivos (*.*)|*.*"
             .InitialDirectory = CType(Environment.SpecialFolder.MyComputer, String)
@@ -547,13 +547,13 @@ Public Class Principal
         End With
 
         'Testa se o Usuário selecionou algum arquivo para importar 
-        If X.FileName = "" Then Exit Sub 'Proteção para sair da janela de diálogo 
+        If dialogo.FileName = "" Then Exit Sub 'Proteção para sair da janela de diálogo 
         Dim txt As String
         Dim TotalRegistros As Integer = -1 'Para asseguarar resultado 
         Dim Importados As Integer = 0
-        TotalRegistros = ImportarTelevox(X.FileName, Importados)
+        TotalRegistros = ImportarTelevox(dialogo.FileName, Importados)
         If TotalRegistros = -1 Then
-            TotalRegistros = ImportarAgenda(X.FileName, Importados)
+            TotalRegistros = ImportarAgenda(dialogo.FileName, Importados)
         End If
         If TotalRegistros = -1 Then
             MessageBox.Show("Não foi possível importar registros desse arquivo!" & vbLf & "Verifique se é um arquivo de agenda válido.", "Agenda MIRIDEX Beta", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -650,7 +650,7 @@ Public Class Principal
             Dim leitor As OleDb.OleDbDataReader = Cmd.ExecuteReader()
             Dim contador As Integer = 0 'Para contar número de campos do registro 
             Dim valores(23) As String
-            Dim insert() As Integer = {80, 30, 30, 30, 30, 30, 50, 50, 80, 30, 30, 20, 9, 5, 255, 30, 80, 50, 50, 6, 25, 20, 20, 20}
+            Dim maximos_valores() As Integer = {80, 30, 30, 30, 30, 30, 50, 50, 80, 30, 30, 20, 9, 5, 255, 30, 80, 50, 50, 6, 25, 20, 20, 20}
             Dim importarValores(totalRegistros - 1, 23) As Object
             My.Forms.Importar.lv1.Items.Clear() 'Limpa a lista, permitindo novas importações  
             Do Until leitor.Read() = False
@@ -659,7 +659,7 @@ Public Class Principal
                         If leitor(contador) Is DBNull.Value Then
                             valores(contador) = " "
                         Else
-                            valores(contador) = Mid(leitor(contador).ToString, 1, insert(contador))
+                            valores(contador) = Mid(leitor(contador).ToString, 1, maximos_valores(contador))
                         End If
                     Next
                     Dim li As New ListViewItem
@@ -1573,12 +1573,12 @@ Public Class Principal
 
     Private Sub EnviarEmail()
         If Lv1.SelectedItems.Count > 0 Then
-            Dim Strip As String
-            Strip = (Lv1.SelectedItems(0).SubItems(3).Text)
-            Strip = Trim(Strip)
-            If Len(Strip) > 1 And InStr(Strip, "@") Then
+            Dim email As String
+            email = (Lv1.SelectedItems(0).SubItems(3).Text)
+            email = Trim(email)
+            If Len(email) > 1 And InStr(email, "@") Then
                 Try
-                    Process.Start("mailto:" & Strip)
+                    Process.Start("mailto:" & email)
                 Catch
                     MessageBox.Show("Houve um erro na abertura do cliente de E-mail padrão do Windows!", "Agenda MIRIDEX Beta", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
@@ -1598,7 +1598,7 @@ Public Class Principal
         Dim VcfTexto As String
         Dim Email As String = " "
         Dim Celular As String = " ", Celular1 As String = " ", Celular2 As String = " "
-        Dim Tentrega As String = " "
+        Dim Endereco As String = " "
         Dim Bairro As String = " "
         Dim Cidade As String = " "
         Dim Estado As String = " "
@@ -1676,8 +1676,8 @@ Public Class Principal
                             campoV &= val
                         End If
                         If Not tel1 = " " Then ramal = Segment(campoV, ";", 2)
-                        Tentrega = Segment(campoV, ";", 3)
-                        Tentrega = QuotedPrintableDecode(Tentrega, "utf-8")
+                        Endereco = Segment(campoV, ";", 3)
+                        Endereco = QuotedPrintableDecode(Endereco, "utf-8")
                         Cidade = Segment(campoV, ";", 4)
                         Cidade = QuotedPrintableDecode(Cidade, "utf-8")
                         Estado = Segment(campoV, ";", 5)
@@ -1728,7 +1728,7 @@ Public Class Principal
                 'Trecho impede que o arquivo seja duplicado
                 If RegistroExiste(nome) = False Then
                     'Tenta adicionar o registro 
-                    If IncluirRegistro(nome, tel, tel1, Celular, Celular1, Celular2, Email, campo_facebook, Tentrega, Bairro, Cidade, Estado, Cep, Nascimento, Observacao, fax, site, twitter, skype, ramal, Pais, Operadora1, Operadora2, Operadora3) Then
+                    If IncluirRegistro(nome, tel, tel1, Celular, Celular1, Celular2, Email, campo_facebook, Endereco, Bairro, Cidade, Estado, Cep, Nascimento, Observacao, fax, site, twitter, skype, ramal, Pais, Operadora1, Operadora2, Operadora3) Then
                         ImportarVcf = 1
                         tel = LTrim(tel)
                         tel1 = LTrim(tel1)
@@ -1769,9 +1769,9 @@ Public Class Principal
     Public Function Segment(ByVal texto As String, ByVal separador As String, ByVal index As Integer) As String
         Dim strSplit() As String 'Armazenará as diversas fatias de informação 
         'Verifica a existência do sinal de dois pontos 
-        Dim findee As Integer = InStr(texto, ":")
-        If findee > 0 Then
-            texto = Mid(texto, findee + 1, Len(texto))
+        Dim doisPontos As Integer = InStr(texto, ":")
+        If doisPontos > 0 Then
+            texto = Mid(texto, doisPontos + 1, Len(texto))
         End If
         strSplit = Split(texto, separador)
         If index - 1 > UBound(strSplit) Then Return String.Empty
@@ -1780,9 +1780,9 @@ Public Class Principal
 
     Public Function SegmentCount(ByVal texto As String, ByVal separador As String) As Integer
         Dim strSplit() As String 'Armazenará as diversas fatias de informação 
-        Dim findee As Integer = InStr(texto, ":")
-        If findee > 0 Then
-            texto = Mid(texto, findee + 1, Len(texto))
+        Dim doisPontos As Integer = InStr(texto, ":")
+        If doisPontos > 0 Then
+            texto = Mid(texto, doisPontos + 1, Len(texto))
         End If
         strSplit = Split(texto, separador)
         SegmentCount = UBound(strSplit) + 1
@@ -2002,8 +2002,8 @@ Public Class Principal
 
 
     Private Sub MenuExportarTelevox_Click()
-        Dim X As New SaveFileDialog
-        With X
+        Dim dialogo As New SaveFileDialog
+        With dialogo
             .CheckPathExists = True
             .CreatePrompt = False
             .OverwritePrompt = True
@@ -2013,14 +2013,14 @@ Public Class Principal
             .Title = "Entre com o nome do arquivo de agenda a ser criado"
         End With
 
-        If X.ShowDialog() = DialogResult.OK Then
-            If ExportaTelevox(X.FileName) Then
+        If dialogo.ShowDialog() = DialogResult.OK Then
+            If ExportaTelevox(dialogo.FileName) Then
                 MessageBox.Show("Exportação concluída com êxito", "Agenda MIRIDEX Beta", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
                 MessageBox.Show("Houve um erro durante a exportação dos registros!", "Agenda MIRIDEX Beta", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
         End If
-        X.Dispose()
+        dialogo.Dispose()
     End Sub
 
     Private Sub MenuExportarVcf_click()
@@ -2137,13 +2137,13 @@ Public Class Principal
         'Incrementa PLetras até que seja maior que a palavra, na SoLetraColuna, exibe o valor das colunas 
         pLetra += 1
         Dim Letra As String = Mid(Lv1.SelectedItems(0).SubItems(SoletraColuna).Text, pLetra, 1)
-        Dim nome As String = Application.StartupPath & "\Sons\Numeros\" & Nomevoz & "\" & Letra & ".wav"
+        Dim arquivo As String = Application.StartupPath & "\Sons\Numeros\" & Nomevoz & "\" & Letra & ".wav"
         'Continua o processamento 
-        If InStr("-0123456789", Letra) > 0 And System.IO.File.Exists(nome) Then
+        If InStr("-0123456789", Letra) > 0 And System.IO.File.Exists(arquivo) Then
             Try
-                My.Computer.Audio.Play(nome, AudioPlayMode.WaitToComplete)
+                My.Computer.Audio.Play(arquivo, AudioPlayMode.WaitToComplete)
             Catch ex As Exception
-                MessageBox.Show("Houve um erro ao reproduzir o arquivo " & nome & "." & vbNewLine & "Verifique o arquivo.", "Agenda MIRIDEX Beta", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show("Houve um erro ao reproduzir o arquivo " & arquivo & "." & vbNewLine & "Verifique o arquivo.", "Agenda MIRIDEX Beta", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
         If pLetra >= Len(Lv1.SelectedItems(0).SubItems(SoletraColuna).Text) Then
@@ -2435,7 +2435,7 @@ Public Class Principal
 
     End Sub
 
-    Private Sub End_Print(ByVal sender As Object, ByVal byvale As System.Drawing.Printing.PrintEventArgs)
+    Private Sub End_Print(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs)
     End Sub
 #End Region
 
