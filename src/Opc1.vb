@@ -17,7 +17,6 @@ Public Class Opc1
         campos(7) = "Campos relativos a endereço"
         campos(8) = "Aniversário"
         campos(9) = "Observações"
-        Dim nomes As String() = campos
         ' Each "1"/"0" entry maps by position to campos, so OpcoesExibicao must hold at most ten
         ' entries.
         Dim opEx As String() = Split(OpcoesExibicao, "|")
@@ -31,7 +30,7 @@ Public Class Opc1
 
         For count As Integer = 0 To UBound(opEx)
             Dim li As New ListViewItem
-            li.Text = nomes(count)
+            li.Text = campos(count)
             lvCampos.Items.Add(li)
             lvCampos.Items(count).Checked = opEx(count) = "1"
         Next

@@ -49,7 +49,7 @@ Public Class Principal
             'Alt+1 e Alt+2 fazem a leitura da coluna correspondente 
             e.Handled = True
             e.SuppressKeyPress = True
-            SoletraColuna = CByte(e.KeyCode - 48)
+            SoletraColuna = CByte(e.KeyCode - Keys.D0)
             If Lv1.SelectedItems.Count = 0 OrElse Len(Lv1.SelectedItems(0).SubItems(SoletraColuna).Text) < 2 Then
                 Timer2.Enabled = False
                 Exit Sub
@@ -1059,8 +1059,7 @@ Public Class Principal
             End If
         End If
 
-        Dim itens As New ListViewItem
-        itens = Lv1.FindItemWithText(nome)
+        Dim itens As ListViewItem = Lv1.FindItemWithText(nome)
         Dim index As Integer = itens.Index
         Dim cmd As OleDb.OleDbCommand = conn.CreateCommand
 
@@ -1106,10 +1105,9 @@ Public Class Principal
         Try
             Dim ultimo As String = CStr(cmm.ExecuteScalar)
             If hoje = ultimo Then Exit Sub
-            Dim str, selAni As String
+            Dim str As String
             Dim hojeAni As String = String.Empty
-            selAni = "SELECT Nome FROM Listel WHERE Aniversario='" & hoje & "'"
-            cmm.CommandText = selAni
+            cmm.CommandText = "SELECT Nome FROM Listel WHERE Aniversario='" & hoje & "'"
             Dim lei As OleDb.OleDbDataReader = cmm.ExecuteReader()
             Do Until lei.Read() = False
                 hojeAni &= lei(0).ToString & "." & vbLf
@@ -1141,7 +1139,6 @@ Public Class Principal
         ''Pt: Preenche os campos da form com dados 
         ''Esta rotina tem uma diferença entre a edição e visualização 
         Dim cmm As OleDb.OleDbCommand = conn.CreateCommand
-        Dim x As Integer = 0
         cmm.CommandText = "Select * From Listel Where Nome=?"
         cmm.Parameters.AddWithValue("Nome", Nome)
         Try
@@ -1243,9 +1240,7 @@ Public Class Principal
                     End With
                 Else
                     'Obtém os valores para visualização
-                    Dim cont As Integer = 0
-                    Dim CampoLegenda() As String = {"Nome: ", "Telefone Residencial: ", "Telefone Comercial: ", "Celular 1: ", "Celular 2: ", "Celular 3: ", "E-mail: ", "Facebook: ", "Logradouro: ", "Bairro: ", "Cidade: ", "Estado: ", "CEP: ", "Aniversário: ", "Observações: " & vbNewLine, "Fax: ", "Web site: ", "Twitter: ", "Skype: ", "Ramal: ", "País: ", "Operadora: ", "Operadora: ", "Operadora: "}
-                    Dim legenda() As String = CampoLegenda
+                    Dim legenda() As String = {"Nome: ", "Telefone Residencial: ", "Telefone Comercial: ", "Celular 1: ", "Celular 2: ", "Celular 3: ", "E-mail: ", "Facebook: ", "Logradouro: ", "Bairro: ", "Cidade: ", "Estado: ", "CEP: ", "Aniversário: ", "Observações: " & vbNewLine, "Fax: ", "Web site: ", "Twitter: ", "Skype: ", "Ramal: ", "País: ", "Operadora: ", "Operadora: ", "Operadora: "}
                     Consulta.txtConsulta.Text = ""
                     Dim valor As String = "", totalCont As Integer = 0
                     Dim ordem() As Integer = {0, 1, 2, 19, 15, 3, 4, 5, 6, 16, 7, 17, 18, 8, 9, 10, 11, 12, 13, 20, 14}
@@ -1374,7 +1369,7 @@ Public Class Principal
     Private Sub MenuRemoverRegistro_Click()
         'Se houver um item selecionado, verifica se realmente deseja remover os dados 
         If Lv1.SelectedItems.Count > 0 Then
-            RemoverRegistro(Lv1.SelectedItems(0).SubItems(0).Text.ToString)
+            RemoverRegistro(Lv1.SelectedItems(0).SubItems(0).Text)
         End If
 
     End Sub
@@ -1961,8 +1956,7 @@ Public Class Principal
                             Campo = "BDAY"
                             If Not campoNome = " " And Not campoNome = String.Empty Then
                                 'ex: 23/03 (ddmm) ==> BDAY:20030323
-                                Dim dataa As Date = Today
-                                campoNome = dataa.Year & Mid(campoNome, 4, 2) & Mid(campoNome, 1, 2)
+                                campoNome = Today.Year & Mid(campoNome, 4, 2) & Mid(campoNome, 1, 2)
                             End If
                     End Select
 
@@ -2091,8 +2085,7 @@ Public Class Principal
 
     Private Function RecuperaUltArq() As String
         'Esta rotina deve abrir o arquivo de configuração e retornar o último arquivo usado 
-        Dim conn1 As OleDb.OleDbConnection = New OleDb.OleDbConnection
-        conn1 = CriarConexao(Application.StartupPath & "\Agenda MIRIDEX.cfg")
+        Dim conn1 As OleDb.OleDbConnection = CriarConexao(Application.StartupPath & "\Agenda MIRIDEX.cfg")
         conn1.Open()
         Dim cmm As OleDb.OleDbCommand = conn1.CreateCommand
         cmm.CommandText = "Select UltArq from config where ultarq <>''"
@@ -2108,8 +2101,7 @@ Public Class Principal
 
     Private Sub TrocarUltArq(ByVal nomeArquivo As String)
         'Altera o nome do arquivo com base no último utilizado 
-        Dim cnn1 As OleDb.OleDbConnection = New OleDb.OleDbConnection
-        cnn1 = CriarConexao(Application.StartupPath & "\Agenda MIRIDEX.cfg")
+        Dim cnn1 As OleDb.OleDbConnection = CriarConexao(Application.StartupPath & "\Agenda MIRIDEX.cfg")
         cnn1.Open()
         With cnn1.CreateCommand
             .CommandText = "Update config  set ultArq = ? where ultarq <>''"
@@ -2224,12 +2216,11 @@ Public Class Principal
     End Function
 
     Private Sub MenuAcoes_Select()
-        Dim menuMLocal As MenuItem = Menu.MenuItems(1)
 
         ''Envio de e-mail tem de verificar se existe o e-mail 
         'Chamar no skype - Verificar se o nome existe 
         'Abrir endereço - Verificar se o site está preenchido 
-        With menuMLocal
+        With Menu.MenuItems(1)
             If Lv1.SelectedItems.Count = 0 Then
                 'Sem itens selecionados, desabilita todas as ações 
                 .MenuItems(0).Enabled = False
