@@ -7,7 +7,7 @@ Public Class Principal
 
     Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
-#Region "Construtor"
+#Region "Eventos da janela principal"
 
     Private Sub Principal_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
     End Sub
@@ -826,7 +826,7 @@ Public Class Principal
 
 #End Region
 
-#Region "Tratamento do ToolTip"
+#Region "Criação de nova agenda"
 
     Private Function CriarNovoArquivo(ByVal arq As String) As Boolean
         Dim connstring As String = "Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & arq
@@ -908,7 +908,7 @@ Public Class Principal
 
 #End Region
 
-#Region "Botão Inserir apresenta o formulário"
+#Region "Tratamento do ToolTip"
     Public Sub MostrarToolTip(ByVal tit As String, ByVal msg As String, ByVal controle As Control)
         If ExibirDica = False Then Exit Sub
         tt.Active = True
@@ -922,7 +922,7 @@ Public Class Principal
 
 #End Region
 
-#Region "Localização de Menus de irmazenamento"
+#Region "Botão Inserir e importação Televox"
     Private Sub btnInserir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInserir.Click
         'Chama a mesma função prevista no MenuItem Add do menu 
         MenuAdicionarRegistro_Click()
@@ -2145,7 +2145,7 @@ Public Class Principal
     End Sub
 #End Region
 
-#Region "Tratmento da lista em ordem alfabética"
+#Region "Tratamento da lista em ordem alfabética"
     Private Sub ListaOrdem_Checked()
 
         mMenu.MenuItems(1).MenuItems(0).Text = "Lista em ordem alfabética"
@@ -2430,7 +2430,7 @@ Public Class Principal
     End Sub
 #End Region
 
-#Region "Retira as referências de quebra de linha no csv de uma informações de agenda"
+#Region "Retira as referências de quebra de linha no arquivo VCF"
     Private Function RetirarQuebraVcf(ByVal arquivo As String) As String
         'Retira “=” no final da linha e a quebra de registro para o processamento do arquivo 
         Dim leitor As New IO.StreamReader(arquivo)
@@ -2440,7 +2440,7 @@ Public Class Principal
     End Function
 #End Region
 
-#Region "Tratamento de codificação para imported Data "
+#Region "Tratamento de codificação dos dados importados"
     Private Function QuotedPrintableDecode(ByVal SourceData As String, ByVal CharSet As String) As Object
         'Decodifica dados de vCard (Content-Transfer-Encoding: quoted-printable)
         Dim oCdoMessage, oCdoDataStream
