@@ -68,7 +68,7 @@ Public Class Principal
         End If
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Principal_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         'Configurações da barra de Status 
         Timer1.Interval = 1000 'tick do relógio para cada mil milésimos de segundo

@@ -23,7 +23,7 @@ Friend Module Programa
 
     ''' <summary>
     ''' Starts the program as its first run does when novo is set (no configuration file yet),
-    ''' else as a later run: the main window is shown, and Form1_Load runs.
+    ''' else as a later run: the main window is shown, and Principal_Load runs.
     ''' </summary>
     Public Function Iniciar(ByVal novo As Boolean) As Principal
         conn.Close()
