@@ -66,7 +66,6 @@ Public Class Formulario
 
 
             'confere se logradouro é nothing, caso seja, não preenche o endereço
-            Dim campos(5) As String
             If Logradouro Is Nothing Then
                 If ExibirDica = True Then
                     Principal.MostrarToolTip("Agenda MIRIDEX Beta", "Há um erro no CEP digitado ou não foi possível realizar a busca.", lbCEP)

@@ -127,12 +127,12 @@ Module ModuloAgenda
         HabilitaControles()
     End Sub
     ''' <summary>
-    ''' bstat True opens and plays &lt;StartupPath&gt;\Sons\Gerais\&lt;arquivo&gt;.mp3 from the
-    ''' start. "wait" blocks the caller until the sound ends. bstat False stops and closes it. Every
+    ''' iniciar True opens and plays &lt;StartupPath&gt;\Sons\Gerais\&lt;arquivo&gt;.mp3 from the
+    ''' start. "wait" blocks the caller until the sound ends. iniciar False stops and closes it. Every
     ''' file uses the alias bgMusic, so a sound must be closed before another is opened. If the file
     ''' is missing, nothing is sent to MCI and the result is False, the function's default.
     ''' </summary>
-    Public Function TocarAudio(ByVal bstat As Boolean, ByVal arquivo As String) As Boolean
+    Public Function TocarAudio(ByVal iniciar As Boolean, ByVal arquivo As String) As Boolean
         Dim errCode As Int32
 
         arquivo = Application.StartupPath & "\Sons\Gerais\" + arquivo + ".mp3"
@@ -142,18 +142,18 @@ Module ModuloAgenda
             ' The quotes keep a path with spaces as one MCI argument.
             arquivo = Chr(34) & arquivo & Chr(34)
 
-            If bstat = True Then
+            If iniciar = True Then
                 Dim arg As String = "open " & arquivo & " type MPEGVideo alias bgMusic wait"
                 errCode = mciSendString(arg, Nothing, 0, 0)
                 arg = "play bgMusic from 0 wait"
                 errCode = mciSendString(arg, Nothing, 0, 0)
-            ElseIf bstat = False Then
+            ElseIf iniciar = False Then
                 Dim arg As String = "stop bgMusic"
                 errCode = mciSendString(arg, Nothing, 0, 0)
                 arg = "close bgMusic wait"
                 errCode = mciSendString(arg, Nothing, 0, 0)
             End If
-            TocarAudio = bstat
+            TocarAudio = iniciar
 
         End If
 

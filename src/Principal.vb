@@ -1715,8 +1715,8 @@ Public Class Principal
 
                     ElseIf VerificaCampoVcf(campoV, "BDAY:") Then
                         'Carrega aniversário 
-                        Dim schar As String = Segment(campoV, ";", 1)
-                        Nascimento = Mid(schar, 7, 2) & "/" & Mid(schar, 5, 2)
+                        Dim data As String = Segment(campoV, ";", 1)
+                        Nascimento = Mid(data, 7, 2) & "/" & Mid(data, 5, 2)
                     End If
                 Next
 
@@ -1913,7 +1913,7 @@ Public Class Principal
                 If IO.File.Exists(arquivo) Then IO.File.Delete(arquivo)
                 escritor = New IO.StreamWriter(arquivo, True, System.Text.Encoding.Default)
                 Dim Campo As String = String.Empty, campoNome As String = String.Empty
-                Dim strNome As String = ";;"
+                Dim endereco As String = ";;"
                 'Montagem básica do texto 
                 Dim VcfTexto As String = "BEGIN:VCARD" & vbNewLine & "VERSION:2.1" & vbNewLine
                 Dim ordenar() As Integer = {0, 1, 2, 15, 3, 4, 5, 6, 16, 7, 17, 18, 8, 9, 10, 11, 12, 13}
@@ -1949,7 +1949,7 @@ Public Class Principal
                         Case 8, 10 To 12
                             Campo = "ADR"
                             campoNome = LTrim(campoNome)
-                            strNome &= campoNome & ";"
+                            endereco &= campoNome & ";"
                         Case 9
                             campoNome = String.Empty
                         Case 13
@@ -1962,8 +1962,8 @@ Public Class Principal
 
                     Campo &= ":"
                     If x >= 8 And x <= 12 Then
-                        If x = 12 And Not strNome = ";;;;;;" Then
-                            campoNome = strNome
+                        If x = 12 And Not endereco = ";;;;;;" Then
+                            campoNome = endereco
                             VcfTexto &= Campo & campoNome & vbNewLine
                         End If
                     Else
@@ -2414,12 +2414,12 @@ Public Class Principal
         Limite = CInt(e.MarginBounds.Height / fontMemo.GetHeight(e.Graphics) - 12)
         Dim dados As String = obterDadosTexto(Lv1.SelectedItems.Item(0).SubItems(0).Text)
         dados = Replace(dados, vbNewLine, "|")
-        Dim rangeV() As String = Split(dados, "|")
+        Dim linhas() As String = Split(dados, "|")
 
         Dim q As Byte = 1
-        Do While LinhaPagina < Limite AndAlso q <= UBound(rangeV)
+        Do While LinhaPagina < Limite AndAlso q <= UBound(linhas)
             Dim Top1 As Single = Top + (LinhaPagina * fontMemo.GetHeight(e.Graphics))
-            e.Graphics.DrawString(rangeV(q), fontMemo, Brushes.Black, Left + 100, Top1, New StringFormat)
+            e.Graphics.DrawString(linhas(q), fontMemo, Brushes.Black, Left + 100, Top1, New StringFormat)
             LinhaPagina += 1
             q += 1
         Loop
