@@ -140,7 +140,7 @@ Module ModuloAgenda
         If Not System.IO.File.Exists(arquivo) Then
         Else
             ' The quotes keep a path with spaces as one MCI argument.
-            arquivo = Chr(34) & arquivo & Chr(34)
+            arquivo = ControlChars.Quote & arquivo & ControlChars.Quote
 
             If iniciar = True Then
                 Dim arg As String = "open " & arquivo & " type MPEGVideo alias bgMusic wait"
